@@ -94,6 +94,23 @@ Partial Public Class frmCareList
     End Sub
 
     ''' <summary>
+    ''' Cancels the record's approval through the care object that Message4List keeps: "1" an
+    ''' inpatient record (SendMessage5In), "2" an outpatient one (SendMessage5). The remainders it
+    ''' hands back go into the record, and the list is read again.
+    ''' </summary>
+    Private Sub CareCancel(ByVal Gubun As String, ByRef careR As CareRecord)
+        Dim YoyangKiho As String = WKSREC(careR.Saup).Yoyangno
+        With careR
+            If Gubun = "1" Then
+                clsCareObject.SendMessage5In(myCon, sURL, .Auto, .Ymd, .admNumber, YoyangKiho, .Jumin, .Suname, clientInfo, clientJumin, nhicID, nhicPassWD, .Baby, .motherJumin, .canpregRest)
+            Else
+                clsCareObject.SendMessage5(myCon, sURL, .Auto, .Ymd, .admNumber, YoyangKiho, .Jumin, .Suname, .candmdRest, clientInfo, clientJumin, nhicID, nhicPassWD, .Baby, .motherJumin, .canpregRest)
+            End If
+        End With
+        ListLoad()
+    End Sub
+
+    ''' <summary>
     ''' Checking clears the chart and name and locks the panel so the list covers all patients.
     ''' Unchecking unlocks it and puts the cursor in the chart box.
     ''' </summary>

@@ -189,7 +189,7 @@ Partial Public Class frmCareList
                 .Cells(lRow, 1).Text = Trim(suName)
                 '개시일
                 .Cells(lRow, 2).Text = Format(Val(iBalk), "0000-00-00")
-                ChalT = Trim(iBalk)
+                ChalT = Trim(iChal)
                 '종료일
                 .Cells(lRow, 3).Text = Format(Val(iChal), "0000-00-00")
                 '보고일
@@ -374,6 +374,7 @@ Partial Public Class frmCareList
         End Select
 
         With sprCareList.Sheets(1)
+            lRow = .ActiveRowIndex
 
             If Trim(.Cells(lRow, 0).Text) = "" Then Return False
 

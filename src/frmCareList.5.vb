@@ -7,8 +7,8 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
-Imports cspModComSpread.modComSpread
-Imports cspModCommon.modCommon
+Imports pelnodexModComSpread.modComSpread
+Imports pelnodexModCommon.modCommon
 
 Partial Public Class frmCareList
     Inherits DevComponents.DotNetBar.OfficeForm

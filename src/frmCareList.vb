@@ -1,11 +1,11 @@
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports DevComponents.DotNetBar
-Imports cspVarSetup.modVariable
-Imports cspModCommon.modFunction
-Imports cspModComSpread.modSpreadSetText
-Imports cspModCommon.modCommon
-Imports cspModCommon.modMessageText
+Imports pelnodexVarSetup.modVariable
+Imports pelnodexModCommon.modFunction
+Imports pelnodexModComSpread.modSpreadSetText
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModCommon.modMessageText
 Imports MySql.Data.MySqlClient
 Imports System.Security.Cryptography
 

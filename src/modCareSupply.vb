@@ -4,16 +4,16 @@ Imports DbDataReader = MySql.Data.MySqlClient.MySqlDataReader
 Imports DbConnection = MySql.Data.MySqlClient.MySqlConnection
 
 
-Imports cspModCommon.modCommon
-Imports cspVarSetup
-Imports cspModComSpread
+Imports pelnodexModCommon.modCommon
+Imports pelnodexVarSetup
+Imports pelnodexModComSpread
 Imports System.Runtime.InteropServices
 Public Module modCareSupply
     Public clsCareObject As Object
     Public Declare Ansi Function WS_Qualify Lib "WebService.dll" (ByVal sURL As String) As Short
     Public Declare Ansi Function WS_Approval Lib "WebService.dll" (ByVal sURL As String) As Short
     Public Declare Ansi Function WS_Cancel Lib "WebService.dll" (ByVal sURL As String) As Short
-    Public Declare Ansi Function WS_AddParam Lib "WebService.dll" (ByVal sKey As String, ByVal sValue As String) As Short
+    Public Declare Ansi Function WS_AddParam Lib "WebService.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal sKey As String, <MarshalAs(UnmanagedType.LPStr)> ByVal sValue As String) As Short
     Public Declare Ansi Function WS_GetValue Lib "WebService.dll" (ByVal nSeq As Integer, ByVal sKey As String, ByVal sValue As String) As Integer
     Public Declare Ansi Function WS_Close Lib "WebService.dll" () As Short
     Public Declare Ansi Function WS_Ping Lib "WebService.dll" (ByVal sURL As String) As Integer
@@ -112,7 +112,7 @@ Public Module modCareSupply
         Public visMcareTgtInfo As String
 
     End Structure
-    Public CurrentUserRecord As cspVarSetup.clsVarSetup.userRecord
+    Public CurrentUserRecord As pelnodexVarSetup.clsVarSetup.userRecord
     Public Structure Msg4Record
         Public sujinjaJuminNo As String
         Public sujinjaJuminNm As String

@@ -57,7 +57,7 @@ Module modNhicInterface
     ''' A Declare statement without a charset modifier marshals String arguments as ANSI. The
     ''' returned pointer is read back with PtrToStringAnsi to match.
     ''' </summary>
-    Private Declare Function Encrypt Lib "NHISLib.dll" (ByVal plainText As String) As System.IntPtr '암호화 함수
+    Private Declare Function Encrypt Lib "NHISLib.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal plainText As String) As System.IntPtr '암호화 함수
     Private Declare Function Decrypt Lib "NHISLib.dll" (ByVal cipherText As String) As System.IntPtr '복호화 함수
 
 
@@ -119,6 +119,9 @@ Module modNhicInterface
         SetCallback(New CallbackDelegate(AddressOf getCallback))
         SocketStop()
         unInitialize()
+
+        ' The result says whether the message went out.
+        nhicInterface = (sendStatus <> 0)
     End Function
 
     ''' <summary>

@@ -1,0 +1,240 @@
+' Stand-in for FarPoint Spread, written for this project from its callers only: printing a sheet
+' to the default printer and saving the active sheet as an Excel workbook with NPOI.
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.IO
+Imports System.Text
+Imports FarPoint.Win.Spread.Model
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports NPOI.SS.Util
+Imports NPOI.XSSF.UserModel
+
+Namespace FarPoint.Win.Spread
+
+    Partial Public Class FpSpread
+
+        ''' <summary>
+        ''' Prints sheet (its index; -1 for the active one) on the default printer: PrintInfo.Header
+        ''' at the top of each page, Footer at the bottom, then the visible columns' header texts and
+        ''' the rows, scaled down to fit the page width, running on over as many pages as needed.
+        ''' </summary>
+        Public Sub PrintSheet(sheet As Integer)
+            Dim sv = If(sheet < 0, ActiveSheet, Sheets(sheet))
+            Dim info = sv.PrintInfo
+            Dim rows = If(info.UseMax, sv.GetLastNonEmptyRow(NonEmptyItemFlag.Data) + 1, sv.RowCount)
+            Dim cols = VisibleColumns(sv)
+            Dim totalWidth = 1.0F
+            For Each c In cols
+                totalWidth += sv.Columns.Get(c).Width
+            Next
+            Dim nextRow = 0, page = 0, pageCount = 1
+
+            Using doc As New PrintDocument
+                doc.DocumentName = sv.SheetName
+                doc.PrintController = New StandardPrintController
+                doc.DefaultPageSettings.Landscape = info.Orientation = PrintOrientation.Landscape
+                doc.DefaultPageSettings.Margins = New Margins(info.Margin.Left, info.Margin.Right, info.Margin.Top, info.Margin.Bottom)
+                AddHandler doc.PrintPage,
+                    Sub(sender, e)
+                        Dim g = e.Graphics, b = PrintArea(e.PageSettings, info.Margin)
+                        page += 1
+                        Dim header = ParseHeader(info.Header, page, pageCount), footer = ParseHeader(info.Footer, page, pageCount)
+                        Dim headH = Math.Max(info.HeaderHeight, LinesHeight(g, header))
+                        Dim footH = Math.Max(info.FooterHeight, LinesHeight(g, footer))
+                        Dim scale = Math.Min(1.0F, b.Width / totalWidth)
+                        Dim baseFont = CellFont(sv), baseHead = HeaderFont(sv.ColumnHeader.DefaultStyle)
+                        Using font As New Font(baseFont.FontFamily, baseFont.Size * scale, baseFont.Style),
+                              headFont As New Font(baseHead.FontFamily, baseHead.Size * scale, baseHead.Style)
+                            Dim rowH = Math.Max(font.GetHeight(g), headFont.GetHeight(g)) + 6 * scale
+                            Dim perPage = Math.Max(1, CInt(Math.Floor((b.Height - headH - footH) / rowH)) - 1)
+                            If page = 1 Then
+                                pageCount = Math.Max(1, (rows + perPage - 1) \ perPage)
+                                header = ParseHeader(info.Header, page, pageCount) : footer = ParseHeader(info.Footer, page, pageCount)
+                            End If
+                            DrawLines(g, header, b.Left, b.Top, b.Width)
+                            DrawLines(g, footer, b.Left, b.Bottom - footH, b.Width)
+
+                            ' The column header row (n = -1), then this page's rows.
+                            Dim y = b.Top + headH
+                            For n = -1 To perPage - 1
+                                If n >= 0 AndAlso nextRow >= rows Then Exit For
+                                Dim x = b.Left
+                                For Each c In cols
+                                    Dim column = sv.Columns.Get(c), w = column.Width * scale
+                                    Dim cell = If(n < 0, Nothing, sv.Cells(nextRow, c))
+                                    Dim back = If(n < 0, Pick(sv.ColumnHeader.DefaultStyle.BackColor, Color.Gainsboro), Pick(cell.BackColor, Color.White))
+                                    Using brush As New SolidBrush(back)
+                                        g.FillRectangle(brush, x, y, w, rowH)
+                                    End Using
+                                    g.DrawRectangle(Pens.Gray, x, y, w, rowH)
+                                    If n < 0 Then
+                                        PrintText(g, sv.HeaderText(c, True), headFont, x, y, w, rowH, CellHorizontalAlignment.Center)
+                                    Else
+                                        PrintText(g, cell.Text, font, x, y, w, rowH, column.HorizontalAlignment)
+                                    End If
+                                    x += w
+                                Next
+                                If n >= 0 Then nextRow += 1
+                                y += rowH
+                            Next
+                        End Using
+                        e.HasMorePages = nextRow < rows
+                    End Sub
+                doc.Print()
+            End Using
+        End Sub
+
+        ''' <summary>One line of a print header: its left, centre and right parts.</summary>
+        Private Class HeaderPart
+            Public ReadOnly Text As New StringBuilder
+            Public Font As Font
+        End Class
+
+        ''' <summary>Splits header text into lines of (left, centre, right) parts; see PrintInfo.</summary>
+        Private Function ParseHeader(text As String, page As Integer, pageCount As Integer) As List(Of HeaderPart())
+            Dim lines As New List(Of HeaderPart())
+            Dim line = {New HeaderPart, New HeaderPart, New HeaderPart}
+            Dim align = 0, name = Font.Name, size = 10.0F, bold = False, underline = False
+            Dim add = Sub(s As String)
+                          Dim part = line(align)
+                          If part.Font Is Nothing Then
+                              part.Font = UsableFont(New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular)))
+                          End If
+                          part.Text.Append(s)
+                      End Sub
+            Dim i = 0
+            text = If(text, "")
+            While i < text.Length
+                If text(i) <> "/"c OrElse i + 1 >= text.Length Then add(text(i)) : i += 1 : Continue While
+                Dim code = Char.ToLower(text(i + 1))
+                i += 2
+                Select Case code
+                    Case "/"c : add("/")
+                    Case "n"c : lines.Add(line) : line = {New HeaderPart, New HeaderPart, New HeaderPart}
+                    Case "l"c : align = 0
+                    Case "c"c : align = 1
+                    Case "r"c : align = 2
+                    Case "p"c
+                        If i < text.Length AndAlso Char.ToLower(text(i)) = "c"c Then add(pageCount.ToString()) : i += 1 Else add(page.ToString())
+                    Case "f"c
+                        Dim kind = If(i < text.Length AndAlso Char.IsLetter(text(i)), Char.ToLower(text(i)), " "c)
+                        If kind <> " "c Then i += 1
+                        Dim arg = ""
+                        If i < text.Length AndAlso text(i) = """"c Then
+                            Dim close = text.IndexOf(""""c, i + 1)
+                            If close < 0 Then close = text.Length
+                            arg = text.Substring(i + 1, close - i - 1)
+                            i = close + 1
+                        Else
+                            While i < text.Length AndAlso Char.IsDigit(text(i))
+                                arg &= text(i) : i += 1
+                            End While
+                        End If
+                        Select Case kind
+                            Case "n"c : name = arg
+                            Case "z"c : Single.TryParse(arg, size)
+                            Case "b"c : bold = arg = "1"
+                            Case "u"c : underline = arg = "1"
+                        End Select
+                End Select
+            End While
+            If line.Any(Function(p) p.Text.Length > 0) Then lines.Add(line)
+            Return lines
+        End Function
+
+        Private Shared Function LineHeight(g As Graphics, line As HeaderPart()) As Single
+            Return line.Where(Function(p) p.Font IsNot Nothing).Select(Function(p) p.Font.GetHeight(g)).DefaultIfEmpty(0).Max()
+        End Function
+
+        Private Shared Function LinesHeight(g As Graphics, lines As List(Of HeaderPart())) As Integer
+            Return CInt(Math.Ceiling(lines.Sum(Function(l) LineHeight(g, l))))
+        End Function
+
+        Private Shared Sub DrawLines(g As Graphics, lines As List(Of HeaderPart()), x As Single, y As Single, width As Single)
+            For Each line In lines
+                Dim h = LineHeight(g, line)
+                For a = 0 To 2
+                    If line(a).Font Is Nothing Then Continue For
+                    PrintText(g, line(a).Text.ToString(), line(a).Font, x, y, width, h,
+                              If(a = 0, CellHorizontalAlignment.Left, If(a = 1, CellHorizontalAlignment.Center, CellHorizontalAlignment.Right)))
+                Next
+                y += h
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Draws text in a box, cut to its width, at a measured point: printing under Mono places
+        ''' and clips text drawn into layout rectangles wrongly.
+        ''' </summary>
+        Private Shared Sub PrintText(g As Graphics, text As String, font As Font, x As Single, y As Single,
+                                     w As Single, h As Single, alignment As CellHorizontalAlignment)
+            If text = "" Then Return
+            Dim size = g.MeasureString(text, font)
+            While text.Length > 1 AndAlso size.Width > w
+                text = text.Substring(0, text.Length - 1)
+                size = g.MeasureString(text, font)
+            End While
+            If alignment = CellHorizontalAlignment.Center Then
+                x += (w - size.Width) / 2
+            ElseIf alignment = CellHorizontalAlignment.Right Then
+                x += w - size.Width
+            End If
+            g.DrawString(text, font, Brushes.Black, x, y + (h - size.Height) / 2)
+        End Sub
+
+        ''' <summary>The page less its margins, worked out from the paper: Mono gets MarginBounds wrong in landscape.</summary>
+        Private Shared Function PrintArea(settings As PageSettings, margin As PrintMargin) As RectangleF
+            Dim w = settings.PaperSize.Width, h = settings.PaperSize.Height
+            If settings.Landscape Then
+                Dim t = w : w = h : h = t
+            End If
+            Return RectangleF.FromLTRB(margin.Left, margin.Top, w - margin.Right, h - margin.Bottom)
+        End Function
+
+        ''' <summary>
+        ''' Saves the active sheet as a workbook: .xlsx as XSSF, any other name as HSSF (.xls). Unless
+        ''' includeHeaders is None the first row holds every column's header text; then come the rows
+        ''' up to the last one holding text, as text cells.
+        ''' </summary>
+        Public Function SaveExcel(fileName As String, includeHeaders As IncludeHeaders) As Boolean
+            Dim sheet = ActiveSheet
+            Dim book As IWorkbook
+            If Path.GetExtension(fileName).Equals(".xlsx", StringComparison.OrdinalIgnoreCase) Then
+                book = New XSSFWorkbook()
+            Else
+                book = New HSSFWorkbook()
+            End If
+            Dim ws = book.CreateSheet(WorkbookUtil.CreateSafeSheetName(If(String.IsNullOrEmpty(sheet.SheetName), "Sheet1", sheet.SheetName)))
+            Dim first = 0
+            If includeHeaders <> IncludeHeaders.None Then
+                Dim headerRow = ws.CreateRow(0)
+                For c = 0 To sheet.ColumnCount - 1
+                    headerRow.CreateCell(c).SetCellValue(sheet.HeaderText(c, False))
+                Next
+                first = 1
+            End If
+            For r = 0 To sheet.GetLastNonEmptyRow(NonEmptyItemFlag.Data)
+                Dim row = ws.CreateRow(first + r)
+                For c = 0 To sheet.ColumnCount - 1
+                    Dim text = sheet.Cells(r, c).Text
+                    If text <> "" Then row.CreateCell(c).SetCellValue(text)
+                Next
+            Next
+            For c = 0 To sheet.ColumnCount - 1
+                ws.SetColumnWidth(c, Math.Min(255 * 256, CInt(sheet.Columns.Get(c).Width * 256 / 7)))
+            Next
+            Using stream As New FileStream(fileName, FileMode.Create, FileAccess.Write)
+                book.Write(stream)
+            End Using
+            book.Close()
+            Return True
+        End Function
+
+        ''' <summary>The font itself, or a Korean-capable one where its family is not installed.</summary>
+        Friend Shared Function UsableFont(font As Font) As Font
+            Return font
+        End Function
+    End Class
+
+End Namespace

@@ -1,0 +1,275 @@
+' Stand-in for FarPoint Spread, written for this project from its callers only: the enums, style,
+' skin, column and print-layout objects its forms set. Most of them only keep their values.
+Imports System.Collections.ObjectModel
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace FarPoint.Win
+
+    Public Enum VisualStyles
+        Auto
+    End Enum
+
+End Namespace
+
+Namespace FarPoint.Win.Spread.Model
+
+    Public Enum ReferenceStyle
+        A1
+        R1C1
+    End Enum
+
+    Public Enum SelectionPolicy
+        [Single]
+    End Enum
+
+    Public Enum SelectionUnit
+        Row
+    End Enum
+
+    ''' <summary>Which header row SaveExcel writes: None writes only the data.</summary>
+    Public Enum IncludeHeaders
+        None
+        ColumnHeadersCustomOnly
+    End Enum
+
+End Namespace
+
+Namespace FarPoint.Win.Spread.CellType
+
+    ''' <summary>Plain text cells; every cell of this stand-in is shown as text.</summary>
+    Public Class TextCellType
+    End Class
+
+End Namespace
+
+Namespace FarPoint.Win.Spread
+
+    Public Enum CellHorizontalAlignment
+        General
+        Left
+        Center
+        Right
+    End Enum
+
+    Public Enum CellVerticalAlignment
+        General
+        Center
+    End Enum
+
+    Public Enum GridLines
+        None
+        Both
+    End Enum
+
+    Public Enum OperationMode
+        Normal
+        ''' <summary>The whole active row is shown highlighted.</summary>
+        RowMode
+    End Enum
+
+    Public Enum NonEmptyItemFlag
+        Data
+    End Enum
+
+    Public Enum PrintOrientation
+        Auto
+        Portrait
+        Landscape
+    End Enum
+
+    Public Enum PrintType
+        All
+    End Enum
+
+    Public Enum ResetOption
+        None
+        Current
+    End Enum
+
+    ''' <summary>A style: the grid draws BackColor, ForeColor and Font when they are set.</summary>
+    Public Class CellStyle
+        Public Property BackColor As Color
+        Public Property ForeColor As Color
+        Public Property Font As Font
+        Public Property HorizontalAlignment As CellHorizontalAlignment
+        Public Property VerticalAlignment As CellVerticalAlignment
+        Public Property NoteIndicatorColor As Color
+        Public Property Parent As String
+        Public Property VisualStyles As VisualStyles
+    End Class
+
+    ''' <summary>
+    ''' A sheet's colour scheme. The grid draws GridLineColor, GridLines and, where the sheet's own
+    ''' styles leave them unset, the cell and header colours; the trailing appearance flags and
+    ''' style names are only kept.
+    ''' </summary>
+    Public Class SheetSkin
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property BackColor As Color
+        Public ReadOnly Property CellBackColor As Color
+        Public ReadOnly Property CellForeColor As Color
+        Public ReadOnly Property GridLineColor As Color
+        Public ReadOnly Property GridLines As GridLines
+        Public ReadOnly Property HeaderBackColor As Color
+        Public ReadOnly Property FooterBackColor As Color
+        Public ReadOnly Property HeaderForeColor As Color
+        Public ReadOnly Property FooterForeColor As Color
+        Public ReadOnly Property SelectionBackColor As Color
+        Public ReadOnly Property SelectionForeColor As Color
+        Public ReadOnly Property ExtraColors As Color()
+        Public ReadOnly Property FlagsAndStyleNames As Object()
+
+        Public Sub New(name As String, backColor As Color, cellBackColor As Color, cellForeColor As Color,
+                       gridLineColor As Color, gridLines As GridLines, headerBackColor As Color,
+                       footerBackColor As Color, headerForeColor As Color, footerForeColor As Color,
+                       selectionBackColor As Color, selectionForeColor As Color, extraColor1 As Color,
+                       extraColor2 As Color, ParamArray flagsAndStyleNames As Object())
+            Me.Name = name : Me.BackColor = backColor
+            Me.CellBackColor = cellBackColor : Me.CellForeColor = cellForeColor
+            Me.GridLineColor = gridLineColor : Me.GridLines = gridLines
+            Me.HeaderBackColor = headerBackColor : Me.FooterBackColor = footerBackColor
+            Me.HeaderForeColor = headerForeColor : Me.FooterForeColor = footerForeColor
+            Me.SelectionBackColor = selectionBackColor : Me.SelectionForeColor = selectionForeColor
+            ExtraColors = {extraColor1, extraColor2}
+            Me.FlagsAndStyleNames = flagsAndStyleNames
+        End Sub
+    End Class
+
+    Public NotInheritable Class DefaultSkins
+        Private Sub New()
+        End Sub
+
+        Public Shared ReadOnly Property Classic As New SheetSkin("Classic", SystemColors.AppWorkspace, Color.White,
+            Color.Black, Color.Silver, GridLines.Both, SystemColors.Control, SystemColors.Control, Color.Black,
+            Color.Black, SystemColors.Highlight, SystemColors.HighlightText, Color.Empty, Color.Empty)
+    End Class
+
+    ''' <summary>A column of a sheet or of one of its headers; Width is in pixels.</summary>
+    Public Class Column
+        Public Property Width As Single = 64
+        Public Property Visible As Boolean = True
+        Public Property Label As String = ""
+        Public Property Locked As Boolean
+        Public Property Tag As Object
+        Public Property CellType As Object
+        Public Property HorizontalAlignment As CellHorizontalAlignment
+        Public Property VerticalAlignment As CellVerticalAlignment
+        Public Property Resizable As Boolean = True
+        Public Property VisualStyles As VisualStyles
+    End Class
+
+    ''' <summary>A row of a header; Height is in pixels, 0 meaning the grid's default.</summary>
+    Public Class Row
+        Public Property Height As Single
+        Public Property Resizable As Boolean = True
+        Public Property VisualStyles As VisualStyles
+    End Class
+
+    ''' <summary>Columns or rows: Get(i) makes the i-th on first use; Default holds the shared settings.</summary>
+    Public Class Bands(Of T As New)
+        Private ReadOnly _items As New List(Of T)
+        Public ReadOnly Property [Default] As New T
+
+        Public Function [Get](index As Integer) As T
+            While _items.Count <= index
+                _items.Add(New T)
+            End While
+            Return _items(index)
+        End Function
+    End Class
+
+    ''' <summary>A header or footer area of a sheet (its own cells, rows, columns and style).</summary>
+    Public Class SheetHeader
+        Public ReadOnly Property Cells As New Cells(New CellStore)
+        Public ReadOnly Property Rows As New Bands(Of Row)
+        Public ReadOnly Property Columns As New Bands(Of Column)
+        Public ReadOnly Property DefaultStyle As New CellStyle
+    End Class
+
+    Public Class PrintMargin
+        Public Property Left As Integer = 50
+        Public Property Right As Integer = 50
+        Public Property Top As Integer = 50
+        Public Property Bottom As Integer = 50
+    End Class
+
+    ''' <summary>
+    ''' How PrintSheet lays a sheet out. Margins and heights are in hundredths of an inch; Header and
+    ''' Footer take /-codes (/l /c /r place text, /n breaks the line, /p and /pc give the page number
+    ''' and count, // is a slash, /fn"name" /fz"size" /fb1 /fu1 set the font, /fs and /f1-style codes
+    ''' are ignored). UseMax prints rows only up to the last one holding text.
+    ''' </summary>
+    Public Class PrintInfo
+        Public Property Header As String = ""
+        Public Property Footer As String = ""
+        Public Property HeaderHeight As Integer
+        Public Property FooterHeight As Integer
+        Public Property Orientation As PrintOrientation
+        Public Property Margin As New PrintMargin
+        Public Property ShowBorder As Boolean = True
+        Public Property UseMax As Boolean = True
+        Public Property UseSmartPrint As Boolean
+        Public Property SmartPrintRules As New SmartPrintRulesCollection
+        Public Property PrintType As PrintType
+    End Class
+
+    ''' <summary>Smart-print rules are kept only; PrintSheet always scales columns to the page width.</summary>
+    Public MustInherit Class SmartPrintRule
+        Public ReadOnly Property ResetOption As ResetOption
+
+        Protected Sub New(resetOption As ResetOption)
+            Me.ResetOption = resetOption
+        End Sub
+    End Class
+
+    Public Class SmartPrintRulesCollection
+        Inherits Collection(Of SmartPrintRule)
+    End Class
+
+    Public Class BestFitColumnRule
+        Inherits SmartPrintRule
+        Public Sub New(resetOption As ResetOption)
+            MyBase.New(resetOption)
+        End Sub
+    End Class
+
+    Public Class LandscapeRule
+        Inherits SmartPrintRule
+        Public Sub New(resetOption As ResetOption)
+            MyBase.New(resetOption)
+        End Sub
+    End Class
+
+    Public Class ScaleRule
+        Inherits SmartPrintRule
+        Public ReadOnly Property StartFactor As Single
+        Public ReadOnly Property EndFactor As Single
+        Public ReadOnly Property Interval As Single
+
+        Public Sub New(resetOption As ResetOption, startFactor As Single, endFactor As Single, interval As Single)
+            MyBase.New(resetOption)
+            Me.StartFactor = startFactor : Me.EndFactor = endFactor : Me.Interval = interval
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' A click on the grid. Row and Column are -1 where the click was on a header: a row-header
+    ''' click has RowHeader True, Row set and Column -1; a column-header click has ColumnHeader True,
+    ''' Column set and Row -1.
+    ''' </summary>
+    Public Class CellClickEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property Button As MouseButtons
+        Public ReadOnly Property Row As Integer
+        Public ReadOnly Property Column As Integer
+        Public ReadOnly Property RowHeader As Boolean
+        Public ReadOnly Property ColumnHeader As Boolean
+
+        Public Sub New(button As MouseButtons, row As Integer, column As Integer, rowHeader As Boolean, columnHeader As Boolean)
+            Me.Button = button : Me.Row = row : Me.Column = column
+            Me.RowHeader = rowHeader : Me.ColumnHeader = columnHeader
+        End Sub
+    End Class
+
+End Namespace
