@@ -159,7 +159,7 @@ Namespace DevComponents.DotNetBar.Controls
             AddHandler _button.Click, Sub(s, e) RaiseEvent ButtonCustomClick(Me, EventArgs.Empty)
             ' The button's own text would not fit its small face, so the dots are drawn here.
             AddHandler _button.Paint, Sub(s, e) TextRenderer.DrawText(e.Graphics, "...", _button.Font,
-                _button.ClientRectangle, SystemColors.ControlText, TextFormatFlags.HorizontalCenter Or TextFormatFlags.Bottom)
+                _button.ClientRectangle, SystemColors.ControlText, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
             ButtonCustom.Changed = Sub() _button.Visible = ButtonCustom.Visible
         End Sub
 

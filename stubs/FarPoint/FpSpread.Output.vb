@@ -37,16 +37,19 @@ Namespace FarPoint.Win.Spread
                 doc.DefaultPageSettings.Margins = New Margins(info.Margin.Left, info.Margin.Right, info.Margin.Top, info.Margin.Bottom)
                 AddHandler doc.PrintPage,
                     Sub(sender, e)
-                        Dim g = e.Graphics, b = PrintArea(e.PageSettings, info.Margin)
+                        ' Drawn in points: Mono misplaces text in the printer's default unit.
+                        Dim g = e.Graphics
+                        g.PageUnit = GraphicsUnit.Point
+                        Dim b = PrintArea(e.PageSettings, info.Margin)
                         page += 1
                         Dim header = ParseHeader(info.Header, page, pageCount), footer = ParseHeader(info.Footer, page, pageCount)
-                        Dim headH = Math.Max(info.HeaderHeight, LinesHeight(g, header))
-                        Dim footH = Math.Max(info.FooterHeight, LinesHeight(g, footer))
-                        Dim scale = Math.Min(1.0F, b.Width / totalWidth)
+                        Dim headH = Math.Max(info.HeaderHeight * 0.72F, LinesHeight(g, header))
+                        Dim footH = Math.Max(info.FooterHeight * 0.72F, LinesHeight(g, footer))
+                        Dim scale = Math.Min(1.0F, b.Width / (totalWidth * 0.75F))
                         Dim baseFont = CellFont(sv), baseHead = HeaderFont(sv.ColumnHeader.DefaultStyle)
                         Using font As New Font(baseFont.FontFamily, baseFont.Size * scale, baseFont.Style),
                               headFont As New Font(baseHead.FontFamily, baseHead.Size * scale, baseHead.Style)
-                            Dim rowH = Math.Max(font.GetHeight(g), headFont.GetHeight(g)) + 6 * scale
+                            Dim rowH = Math.Max(TextHeight(g, font), TextHeight(g, headFont)) + 2 * scale
                             Dim perPage = Math.Max(1, CInt(Math.Floor((b.Height - headH - footH) / rowH)) - 1)
                             If page = 1 Then
                                 pageCount = Math.Max(1, (rows + perPage - 1) \ perPage)
@@ -61,7 +64,7 @@ Namespace FarPoint.Win.Spread
                                 If n >= 0 AndAlso nextRow >= rows Then Exit For
                                 Dim x = b.Left
                                 For Each c In cols
-                                    Dim column = sv.Columns.Get(c), w = column.Width * scale
+                                    Dim column = sv.Columns.Get(c), w = column.Width * 0.75F * scale
                                     Dim cell = If(n < 0, Nothing, sv.Cells(nextRow, c))
                                     Dim back = If(n < 0, Pick(sv.ColumnHeader.DefaultStyle.BackColor, Color.Gainsboro), Pick(cell.BackColor, Color.White))
                                     Using brush As New SolidBrush(back)
@@ -96,11 +99,14 @@ Namespace FarPoint.Win.Spread
             Dim lines As New List(Of HeaderPart())
             Dim line = {New HeaderPart, New HeaderPart, New HeaderPart}
             Dim align = 0, name = Font.Name, size = 10.0F, bold = False, underline = False
+            Dim current As Font = Nothing
+            ' A part takes the font in force at its last visible text (or its first text).
             Dim add = Sub(s As String)
-                          Dim part = line(align)
-                          If part.Font Is Nothing Then
-                              part.Font = UsableFont(New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular)))
+                          If current Is Nothing Then
+                              current = UsableFont(New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular)))
                           End If
+                          Dim part = line(align)
+                          If part.Font Is Nothing OrElse s.Trim() <> "" Then part.Font = current
                           part.Text.Append(s)
                       End Sub
             Dim i = 0
@@ -137,6 +143,7 @@ Namespace FarPoint.Win.Spread
                             Case "b"c : bold = arg = "1"
                             Case "u"c : underline = arg = "1"
                         End Select
+                        current = Nothing
                 End Select
             End While
             If line.Any(Function(p) p.Text.Length > 0) Then lines.Add(line)
@@ -144,18 +151,18 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Private Shared Function LineHeight(g As Graphics, line As HeaderPart()) As Single
-            Return line.Where(Function(p) p.Font IsNot Nothing).Select(Function(p) p.Font.GetHeight(g)).DefaultIfEmpty(0).Max()
+            Return line.Where(Function(p) p.Font IsNot Nothing).Select(Function(p) TextHeight(g, p.Font)).DefaultIfEmpty(0).Max()
         End Function
 
-        Private Shared Function LinesHeight(g As Graphics, lines As List(Of HeaderPart())) As Integer
-            Return CInt(Math.Ceiling(lines.Sum(Function(l) LineHeight(g, l))))
+        Private Shared Function LinesHeight(g As Graphics, lines As List(Of HeaderPart())) As Single
+            Return lines.Sum(Function(l) LineHeight(g, l))
         End Function
 
         Private Shared Sub DrawLines(g As Graphics, lines As List(Of HeaderPart()), x As Single, y As Single, width As Single)
             For Each line In lines
                 Dim h = LineHeight(g, line)
                 For a = 0 To 2
-                    If line(a).Font Is Nothing Then Continue For
+                    If line(a).Font Is Nothing OrElse line(a).Text.ToString().Trim() = "" Then Continue For
                     PrintText(g, line(a).Text.ToString(), line(a).Font, x, y, width, h,
                               If(a = 0, CellHorizontalAlignment.Left, If(a = 1, CellHorizontalAlignment.Center, CellHorizontalAlignment.Right)))
                 Next
@@ -183,13 +190,21 @@ Namespace FarPoint.Win.Spread
             g.DrawString(text, font, Brushes.Black, x, y + (h - size.Height) / 2)
         End Sub
 
-        ''' <summary>The page less its margins, worked out from the paper: Mono gets MarginBounds wrong in landscape.</summary>
+        ''' <summary>The height text takes as drawn (under Mono more than Font.GetHeight).</summary>
+        Private Shared Function TextHeight(g As Graphics, font As Font) As Single
+            Return g.MeasureString("가", font).Height
+        End Function
+
+        ''' <summary>
+        ''' The page less its margins, in points, worked out from the paper (hundredths of an inch):
+        ''' Mono gets MarginBounds wrong in landscape.
+        ''' </summary>
         Private Shared Function PrintArea(settings As PageSettings, margin As PrintMargin) As RectangleF
             Dim w = settings.PaperSize.Width, h = settings.PaperSize.Height
             If settings.Landscape Then
                 Dim t = w : w = h : h = t
             End If
-            Return RectangleF.FromLTRB(margin.Left, margin.Top, w - margin.Right, h - margin.Bottom)
+            Return RectangleF.FromLTRB(margin.Left * 0.72F, margin.Top * 0.72F, (w - margin.Right) * 0.72F, (h - margin.Bottom) * 0.72F)
         End Function
 
         ''' <summary>

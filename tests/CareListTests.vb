@@ -1,0 +1,178 @@
+Imports System.IO
+Imports callaTo
+
+''' <summary>
+''' The approval list window (J1–J7), opened through Message4List as a host does.
+''' </summary>
+Public Class CareListTests
+    Implements IDisposable
+
+    Private Const Kim As String = "sujinjaJuminNo=8001011234567" & vbTab & "sujinjaJuminNm=김민수" & vbTab & "qlfType=7" & vbTab & "cfhcRem=100000" & vbTab & "pregRemAmt=0"
+    Private Const Lee As String = "sujinjaJuminNo=9002022345678" & vbTab & "sujinjaJuminNm=이영희" & vbTab & "qlfType=8" & vbTab & "cfhcRem=100000" & vbTab & "pregRemAmt=0"
+    Private frm As frmCareList
+
+    Public Sub New()
+        ResetDatabase(Kim, Lee)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If frm IsNot Nothing AndAlso Not frm.IsDisposed Then frm.Dispose()
+    End Sub
+
+    Private Sub Search(symd As String, eymd As String, Optional inpatient As Boolean = False, Optional totals As Boolean = False)
+        frm.optIb.Checked = inpatient
+        frm.optWe.Checked = Not inpatient
+        frm.HapCheckBox.Checked = totals
+        frm.dtpSymd.Value = Date.ParseExact(symd, "yyyyMMdd", Nothing)
+        frm.dtpEymd.Value = Date.ParseExact(eymd, "yyyyMMdd", Nothing)
+        frm.btnStart.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub OutpatientSearchListsTheTabsRowsWithDayMonthAndTotalRows()
+        AddClaim("00000001", "20261130", "1", 1000)
+        AddClaim("00000002", "20261201", "1", 2000)
+        AddClaim("00000001", "20261201", "1", 3000)
+        AddClaim("00000002", "20261202", "2", 4000)
+        frm = OpenList()
+
+        Search("20261101", "20261231")
+        Dim rows = SheetRows(frm.sprCareList.ActiveSheet, 11)
+        Assert.Equal(3, rows.Count)
+        Assert.Equal({"2026-11-30", "00000001", "김민수", "의료급여1종", "800101-1******"}, rows(0).Split("|"c).Take(5))
+
+        Search("20261101", "20261231", totals:=True)
+        rows = SheetRows(frm.sprCareList.ActiveSheet, 11)
+        Assert.Equal({"2026-11-30", "♠ 일합계", "◈ 월합계", "2026-12-01", "", "♠ 일합계", "◈ 월합계", "♣ 총합계"}, rows.Select(Function(r) r.Split("|"c)(0)))
+        Assert.EndsWith("|5,000", rows(6))
+        Assert.Equal("3 건", rows(7).Split("|"c)(1))
+
+        ' The failure tab lists the claim sent at failure time, read from its own columns.
+        frm.stiAuth2.RaiseClick()
+        Assert.Equal(1, frm.sTabCare.SelectedTabIndex)
+        Assert.Equal("2026-12-02|00000002|이영희", SheetRows(frm.sprCareList.ActiveSheet, 2)(0))
+    End Sub
+
+    <Fact>
+    Public Sub InpatientListGivesOneDayTotalPerClaimDate()
+        AddClaimIn("00000001", "20261101", "20261130", "1", 10000)
+        AddClaimIn("00000002", "20261115", "20261130", "1", 20000)
+        AddClaimIn("00000003", "20261120", "20261210", "1", 30000)
+        frm = OpenList()
+
+        Search("20261101", "20261231", inpatient:=True, totals:=True)
+        Assert.Same(frm.sprCareList_Sheet2, frm.sprCareList.ActiveSheet)
+        Dim firsts = SheetRows(frm.sprCareList.ActiveSheet, 1).Select(Function(r) r.Split("|"c)(0)).Where(Function(c) c <> "").ToList()
+        Assert.Equal({"00000001", "00000002", "♠ 일합계", "◈ 월합계", "00000003", "♠ 일합계", "◈ 월합계", "♣ 총합계"}, firsts)
+    End Sub
+
+    <Fact>
+    Public Sub SearchAndPrintAreRefusedWithoutTheUsersRights()
+        AddClaim("00000001", Today8, "1", 1000)
+        frm = OpenList(aSelect:="0", aPrint:="0")
+        Dim texts = WithDialogs(Sub() frm.btnStart.PerformClick())
+        Assert.Contains("`조회`권한이 없습니다", texts.Single())
+        Assert.Equal(-1, frm.sprCareList.ActiveSheet.GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data))
+
+        frm.sprCareList.ActiveSheet.RowCount = 1
+        frm.sprCareList.ActiveSheet.Cells(0, 1).Text = "00000001"
+        texts = WithDialogs(Sub() frm.btnPrint.PerformClick())
+        Assert.Contains("`출력`권한이 없습니다", texts.Single())
+    End Sub
+
+    <Fact>
+    Public Sub ChartBoxPadsTheNumberAndShowsThePatientAndClearsAnUnknownChart()
+        frm = OpenList()
+        frm.chkAll.Checked = False
+        Dim pressEnter = Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(frm.txtChart, {New KeyEventArgs(Keys.Enter)})
+        frm.txtChart.Text = "2"
+        pressEnter()
+        Assert.Equal("00000002", frm.txtChart.Text)
+        Assert.Equal("이영희", frm.lblSuname.Text)
+
+        frm.txtChart.Text = "77"
+        pressEnter()
+        Assert.Equal("", frm.txtChart.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ChartButtonSearchesPatientsByNameAndReturnsTheChosenOne()
+        frm = OpenList()
+        frm.chkAll.Checked = False
+        Dim press = Sub(f As Form, key As Keys) GetType(Form).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(f, {New KeyEventArgs(key)})
+        Dim choose = Function(typed As String, key As Keys) WithDialogs(
+            Sub() frm.txtChart.Controls.OfType(Of Button)().First().PerformClick(),
+            Function(f)
+                f.ActiveControl = f.Controls("txtFind")
+                f.ActiveControl.Text = typed
+                press(f, Keys.Enter)
+                Dim list = CType(f.Controls("lstWj"), ListView)
+                Assert.Equal(1, list.Items.Count)
+                f.ActiveControl = list
+                press(f, key)
+                Return False
+            End Function)
+
+        choose("영희", Keys.Enter)
+        Assert.Equal("00000002", frm.txtChart.Text)
+        Assert.Equal("이영희", frm.lblSuname.Text)
+
+        choose("민수", Keys.Escape)
+        Assert.Equal("00000002", frm.txtChart.Text)
+        Assert.Equal("이영희", frm.lblSuname.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PrintingSendsTheListToThePrinter()
+        AddClaim("00000001", Today8, "1", 1000)
+        frm = OpenList()
+        frm.btnStart.PerformClick()
+        Dim pdfDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(pdfDir)
+        Dim before = Directory.GetFiles(pdfDir).Length
+        WithDialogs(Sub() frm.btnPrint.PerformClick(), Function(f) f.GetType().Name = "MessageBoxForm")
+        Dim waited = Stopwatch.StartNew()
+        Do While Directory.GetFiles(pdfDir).Length = before And waited.ElapsedMilliseconds < 20000
+            Threading.Thread.Sleep(250)
+        Loop
+        Assert.Equal(before + 1, Directory.GetFiles(pdfDir).Length)
+    End Sub
+
+    <Fact>
+    Public Sub SavingAsExcelWritesTheListWithItsHeaders()
+        AddClaim("00000001", Today8, "1", 1000)
+        frm = OpenList()
+        frm.btnStart.PerformClick()
+        frm.cmbPrint.SelectedIndex = 1
+        Dim file As String = Path.Combine(WorkDir, "list.xls")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim texts = WithDialogs(Sub() frm.btnPrint.PerformClick(),
+            Function(f)
+                Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                Dim owner = f.GetType().GetField("owner", flags)
+                If owner Is Nothing OrElse Not TypeOf owner.GetValue(f) Is SaveFileDialog Then Return True
+                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner.GetValue(f)), ComboBox).Text = file
+                CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner.GetValue(f)), Button).PerformClick()
+                Return False
+            End Function)
+        Assert.Contains("성공적으로 저장되었습니다", texts.Last())
+        Using s = IO.File.OpenRead(file)
+            Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
+            Assert.Equal("진료일자", sheet.GetRow(0).GetCell(0).StringCellValue)
+            Assert.Equal("김민수", sheet.GetRow(1).GetCell(2).StringCellValue)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrinterSetupOpensThePrintDialog()
+        frm = OpenList()
+        Dim dialogs As New List(Of String)
+        WithDialogs(Sub() frm.btnPrintSet.PerformClick(), Function(f)
+                                                              dialogs.Add(f.GetType().FullName)
+                                                              Return True
+                                                          End Function)
+        Assert.Contains("Print", dialogs.First())
+    End Sub
+End Class
