@@ -38,18 +38,18 @@ Public Class frmCareSelect
             .ClearRange(0, 0, .RowCount - 1, .ColumnCount - 1, True)
             .RowCount = Rows
 
-            ' Rows must not exceed the length of m2R.
-            For i = 0 To Rows - 1
-                .Cells(i, 0).Text = Format(Val(m2R(i).sujinjaJuminNo), "000000-0000000")
-                .Cells(i, 1).Text = Trim(m2R(i).sujinjaJuminNm)
-                .Cells(i, 2).Text = Format(Val(m2R(i).qlfChwidukDt), "0000-00-00")
-                .Cells(i, 3).Text = CodeMyungSeek("유형", Trim(m2R(i).Yuhyung), False, "", False)
-                .Cells(i, 4).Text = CodeMyungSeek("종별", Trim(m2R(i).Jongbl), False, "", False)
-                .Cells(i, 5).Text = Trim(m2R(i).protAdminSym)
-                .Cells(i, 6).Text = Format(Val(m2R(i).payRestricDt), "0000-00-00")
+            ' m2R is 1-based, as SendMessage fills it: record i goes to row i - 1.
+            For i = 1 To Rows
+                .Cells(i - 1, 0).Text = Format(Val(m2R(i).sujinjaJuminNo), "000000-0000000")
+                .Cells(i - 1, 1).Text = Trim(m2R(i).sujinjaJuminNm)
+                .Cells(i - 1, 2).Text = Format(Val(m2R(i).qlfChwidukDt), "0000-00-00")
+                .Cells(i - 1, 3).Text = CodeMyungSeek("유형", Trim(m2R(i).Yuhyung), False, "", False)
+                .Cells(i - 1, 4).Text = CodeMyungSeek("종별", Trim(m2R(i).Jongbl), False, "", False)
+                .Cells(i - 1, 5).Text = Trim(m2R(i).protAdminSym)
+                .Cells(i - 1, 6).Text = Format(Val(m2R(i).payRestricDt), "0000-00-00")
                 ' Column 7 holds the array index that the double-click handler reads back into
                 ' sInx.
-                .Cells(i, 7).Text = i
+                .Cells(i - 1, 7).Text = i
             Next
 
         End With

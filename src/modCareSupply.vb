@@ -215,9 +215,10 @@ Public Module modCareSupply
                 If IsDBNull(.GetValue(0)("maxdisnumber")) Or Trim(CStr(.GetValue(0)("maxdisnumber") & "")) = "" Then
                     rtn = YoyangKiho & Ymd & "9100001"
                 Else
-                    ' The full stored number is incremented as a number, so its leading YoyangKiho
-                    ' and Ymd come from the stored value, not from the arguments.
-                    rtn = CStr(.GetValue(0)("maxdisnumber") + 1)
+                    ' The full stored number is incremented as a Decimal, which holds all its 23
+                    ' digits, so its leading YoyangKiho and Ymd come from the stored value, not from
+                    ' the arguments.
+                    rtn = CStr(CDec(.GetValue(0)("maxdisnumber")) + 1)
                 End If
             End With
         End If

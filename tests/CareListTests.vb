@@ -168,11 +168,54 @@ Public Class CareListTests
     <Fact>
     Public Sub PrinterSetupOpensThePrintDialog()
         frm = OpenList()
-        Dim dialogs As New List(Of String)
-        WithDialogs(Sub() frm.btnPrintSet.PerformClick(), Function(f)
-                                                              dialogs.Add(f.GetType().FullName)
-                                                              Return True
-                                                          End Function)
-        Assert.Contains("Print", dialogs.First())
+        Dim dialogs As New List(Of Object)
+        WithDialogs(Sub() frm.btnPrintSet.PerformClick(),
+                    Function(f)
+                        dialogs.Add(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f))
+                        Return True
+                    End Function)
+        Assert.IsType(Of PrintDialog)(dialogs.First())
+    End Sub
+    Private Shared Sub Approvals(ParamArray numbers() As String)
+        IO.File.WriteAllLines(Registry & ".adm", numbers.Select(Function(n) String.Join(vbTab, {"cfhcCfrNo=" & n, "state=approved",
+            "sujinjaJuminNo=" & If(n.EndsWith("1"), "8001011234567", "9002022345678"), "ykiho=12345678", "selfPartBrdnAmt=1000", "cfhcDmdAmt=5000", "pregDmndAmt=0"})))
+    End Sub
+
+    Private Sub CancelRow(row As Integer)
+        frm.sprCareList.PerformCellClick(row, 1, MouseButtons.Right)
+        WithDialogs(Sub() frm.sprCareList.ContextMenuStrip.Items(0).PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub CancellingAnApprovalCancelsTheActiveRowAndGivesTheBalanceBack()
+        Approvals("A01", "A02", "A11", "A12")
+        AddClaim("00000001", Today8, "1", 1000, "A01")
+        AddClaim("00000002", Today8, "1", 1000, "A02")
+        AddClaimIn("00000001", Today8, Today8, "1", 1000, "A11")
+        AddClaimIn("00000002", Today8, Today8, "1", 1000, "A12")
+        frm = OpenList()
+        frm.btnStart.PerformClick()
+        CancelRow(1)
+        Assert.Equal("A01:1 A02:4", Scalar("SELECT GROUP_CONCAT(msg4_admnumber, ':', msg4_gubun ORDER BY msg4_admnumber SEPARATOR ' ') FROM nmessage4"))
+        Assert.Equal(0, frm.sprCareList.ActiveSheet.GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data))
+        Assert.Contains("cfhcRem=105000", IO.File.ReadAllLines(Registry)(1))
+
+        Search(Today8, Today8, inpatient:=True)
+        CancelRow(1)
+        Assert.Equal("A11:1 A12:4", Scalar("SELECT GROUP_CONCAT(msg4_admnumber, ':', msg4_gubun ORDER BY msg4_admnumber SEPARATOR ' ') FROM nmessage4in"))
+        Assert.Contains("cfhcRem=110000", IO.File.ReadAllLines(Registry)(1))
+    End Sub
+
+    <Fact>
+    Public Sub CancellingIsRefusedWithoutEligibilityUse()
+        Approvals("A01")
+        Exec("UPDATE clisetup SET cli_value = 'N' WHERE cli_code = '77'")
+        AddClaim("00000001", Today8, "1", 1000, "A01")
+        frm = OpenList()
+        frm.btnStart.PerformClick()
+        frm.sprCareList.PerformCellClick(0, 1, MouseButtons.Right)
+        Dim texts = WithDialogs(Sub() frm.sprCareList.ContextMenuStrip.Items(0).PerformClick())
+        Assert.Contains("승인취소할 수 없습니다", texts.Single())
+        Assert.Equal("1", Scalar("SELECT msg4_gubun FROM nmessage4"))
     End Sub
 End Class

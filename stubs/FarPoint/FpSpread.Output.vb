@@ -103,7 +103,7 @@ Namespace FarPoint.Win.Spread
             ' A part takes the font in force at its last visible text (or its first text).
             Dim add = Sub(s As String)
                           If current Is Nothing Then
-                              current = UsableFont(New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular)))
+                              current = New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular))
                           End If
                           Dim part = line(align)
                           If part.Font Is Nothing OrElse s.Trim() <> "" Then part.Font = current
@@ -244,11 +244,6 @@ Namespace FarPoint.Win.Spread
             End Using
             book.Close()
             Return True
-        End Function
-
-        ''' <summary>The font itself, or a Korean-capable one where its family is not installed.</summary>
-        Friend Shared Function UsableFont(font As Font) As Font
-            Return font
         End Function
     End Class
 

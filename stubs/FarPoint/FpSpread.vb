@@ -172,11 +172,11 @@ Namespace FarPoint.Win.Spread
         ' ---- Layout ----
 
         Private Function CellFont(sheet As SheetView) As Font
-            Return UsableFont(If(sheet.DefaultStyle.Font, Font))
+            Return If(sheet.DefaultStyle.Font, Font)
         End Function
 
         Private Function HeaderFont(style As CellStyle) As Font
-            Return UsableFont(If(style.Font, Font))
+            Return If(style.Font, Font)
         End Function
 
         Private Function RowHeight(sheet As SheetView) As Integer
