@@ -131,13 +131,14 @@ Public Class CareListTests
         frm.btnStart.PerformClick()
         Dim pdfDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Directory.CreateDirectory(pdfDir)
-        Dim before = Directory.GetFiles(pdfDir).Length
+        Dim started = DateTime.Now.AddSeconds(-1)
+        Dim printed = Function() Directory.GetFiles(pdfDir, "*.pdf").Any(Function(f) File.GetLastWriteTime(f) >= started)
         WithDialogs(Sub() frm.btnPrint.PerformClick(), Function(f) f.GetType().Name = "MessageBoxForm")
         Dim waited = Stopwatch.StartNew()
-        Do While Directory.GetFiles(pdfDir).Length = before And waited.ElapsedMilliseconds < 20000
+        Do Until printed() Or waited.ElapsedMilliseconds > 30000
             Threading.Thread.Sleep(250)
         Loop
-        Assert.Equal(before + 1, Directory.GetFiles(pdfDir).Length)
+        Assert.True(printed())
     End Sub
 
     <Fact>

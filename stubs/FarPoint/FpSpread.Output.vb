@@ -15,19 +15,15 @@ Namespace FarPoint.Win.Spread
     Partial Public Class FpSpread
 
         ''' <summary>
-        ''' Prints sheet (its index; -1 for the active one) on the default printer: PrintInfo.Header
-        ''' at the top of each page, Footer at the bottom, then the visible columns' header texts and
-        ''' the rows, scaled down to fit the page width, running on over as many pages as needed.
+        ''' Prints a sheet (by index; -1 for the active one) on the default printer: PrintInfo.Header
+        ''' on top of each page, then the visible columns' header texts and the rows, scaled to the
+        ''' page width, running on over as many pages as needed.
         ''' </summary>
         Public Sub PrintSheet(sheet As Integer)
             Dim sv = If(sheet < 0, ActiveSheet, Sheets(sheet))
-            Dim info = sv.PrintInfo
+            Dim info = sv.PrintInfo, cols = VisibleColumns(sv)
             Dim rows = If(info.UseMax, sv.GetLastNonEmptyRow(NonEmptyItemFlag.Data) + 1, sv.RowCount)
-            Dim cols = VisibleColumns(sv)
-            Dim totalWidth = 1.0F
-            For Each c In cols
-                totalWidth += sv.Columns.Get(c).Width
-            Next
+            Dim tableWidth = cols.Sum(Function(c) sv.Columns.Get(c).Width) * 0.75F + 1   ' pixels to points
             Dim nextRow = 0, page = 0, pageCount = 1
 
             Using doc As New PrintDocument
@@ -37,26 +33,20 @@ Namespace FarPoint.Win.Spread
                 doc.DefaultPageSettings.Margins = New Margins(info.Margin.Left, info.Margin.Right, info.Margin.Top, info.Margin.Bottom)
                 AddHandler doc.PrintPage,
                     Sub(sender, e)
-                        ' Drawn in points: Mono misplaces text in the printer's default unit.
+                        ' Everything is drawn in points: Mono misplaces text in the printer's default unit.
                         Dim g = e.Graphics
                         g.PageUnit = GraphicsUnit.Point
                         Dim b = PrintArea(e.PageSettings, info.Margin)
                         page += 1
-                        Dim header = ParseHeader(info.Header, page, pageCount), footer = ParseHeader(info.Footer, page, pageCount)
-                        Dim headH = Math.Max(info.HeaderHeight * 0.72F, LinesHeight(g, header))
-                        Dim footH = Math.Max(info.FooterHeight * 0.72F, LinesHeight(g, footer))
-                        Dim scale = Math.Min(1.0F, b.Width / (totalWidth * 0.75F))
+                        Dim headH = Math.Max(info.HeaderHeight * 0.72F, LinesHeight(g, ParseHeader(info.Header, 1, 1)))
+                        Dim scale = Math.Min(1.0F, b.Width / tableWidth)
                         Dim baseFont = CellFont(sv), baseHead = HeaderFont(sv.ColumnHeader.DefaultStyle)
                         Using font As New Font(baseFont.FontFamily, baseFont.Size * scale, baseFont.Style),
                               headFont As New Font(baseHead.FontFamily, baseHead.Size * scale, baseHead.Style)
                             Dim rowH = Math.Max(TextHeight(g, font), TextHeight(g, headFont)) + 2 * scale
-                            Dim perPage = Math.Max(1, CInt(Math.Floor((b.Height - headH - footH) / rowH)) - 1)
-                            If page = 1 Then
-                                pageCount = Math.Max(1, (rows + perPage - 1) \ perPage)
-                                header = ParseHeader(info.Header, page, pageCount) : footer = ParseHeader(info.Footer, page, pageCount)
-                            End If
-                            DrawLines(g, header, b.Left, b.Top, b.Width)
-                            DrawLines(g, footer, b.Left, b.Bottom - footH, b.Width)
+                            Dim perPage = Math.Max(1, CInt(Math.Floor((b.Height - headH) / rowH)) - 1)
+                            If page = 1 Then pageCount = Math.Max(1, (rows + perPage - 1) \ perPage)
+                            DrawLines(g, ParseHeader(info.Header, page, pageCount), b.Left, b.Top, b.Width)
 
                             ' The column header row (n = -1), then this page's rows.
                             Dim y = b.Top + headH
@@ -66,13 +56,13 @@ Namespace FarPoint.Win.Spread
                                 For Each c In cols
                                     Dim column = sv.Columns.Get(c), w = column.Width * 0.75F * scale
                                     Dim cell = If(n < 0, Nothing, sv.Cells(nextRow, c))
-                                    Dim back = If(n < 0, Pick(sv.ColumnHeader.DefaultStyle.BackColor, Color.Gainsboro), Pick(cell.BackColor, Color.White))
-                                    Using brush As New SolidBrush(back)
+                                    Using brush As New SolidBrush(If(n < 0, Pick(sv.ColumnHeader.DefaultStyle.BackColor, Color.Gainsboro),
+                                                                           Pick(cell.BackColor, Color.White)))
                                         g.FillRectangle(brush, x, y, w, rowH)
                                     End Using
                                     g.DrawRectangle(Pens.Gray, x, y, w, rowH)
                                     If n < 0 Then
-                                        PrintText(g, sv.HeaderText(c, True), headFont, x, y, w, rowH, CellHorizontalAlignment.Center)
+                                        PrintText(g, sv.HeaderText(c), headFont, x, y, w, rowH, CellHorizontalAlignment.Center)
                                     Else
                                         PrintText(g, cell.Text, font, x, y, w, rowH, column.HorizontalAlignment)
                                     End If
@@ -88,7 +78,7 @@ Namespace FarPoint.Win.Spread
             End Using
         End Sub
 
-        ''' <summary>One line of a print header: its left, centre and right parts.</summary>
+        ''' <summary>Part of a header line; a line has a left, a centre and a right part.</summary>
         Private Class HeaderPart
             Public ReadOnly Text As New StringBuilder
             Public Font As Font
@@ -96,21 +86,17 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>Splits header text into lines of (left, centre, right) parts; see PrintInfo.</summary>
         Private Function ParseHeader(text As String, page As Integer, pageCount As Integer) As List(Of HeaderPart())
-            Dim lines As New List(Of HeaderPart())
-            Dim line = {New HeaderPart, New HeaderPart, New HeaderPart}
+            Dim lines As New List(Of HeaderPart()), line = {New HeaderPart, New HeaderPart, New HeaderPart}
             Dim align = 0, name = Font.Name, size = 10.0F, bold = False, underline = False
             Dim current As Font = Nothing
-            ' A part takes the font in force at its last visible text (or its first text).
+            ' A part takes the font in force at its last visible text (or at its first text).
             Dim add = Sub(s As String)
-                          If current Is Nothing Then
-                              current = New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular))
-                          End If
-                          Dim part = line(align)
-                          If part.Font Is Nothing OrElse s.Trim() <> "" Then part.Font = current
-                          part.Text.Append(s)
+                          If current Is Nothing Then current = New Font(name, size, If(bold, FontStyle.Bold, FontStyle.Regular) Or If(underline, FontStyle.Underline, FontStyle.Regular))
+                          If line(align).Font Is Nothing OrElse s.Trim() <> "" Then line(align).Font = current
+                          line(align).Text.Append(s)
                       End Sub
-            Dim i = 0
             text = If(text, "")
+            Dim i = 0
             While i < text.Length
                 If text(i) <> "/"c OrElse i + 1 >= text.Length Then add(text(i)) : i += 1 : Continue While
                 Dim code = Char.ToLower(text(i + 1))
@@ -124,6 +110,7 @@ Namespace FarPoint.Win.Spread
                     Case "p"c
                         If i < text.Length AndAlso Char.ToLower(text(i)) = "c"c Then add(pageCount.ToString()) : i += 1 Else add(page.ToString())
                     Case "f"c
+                        ' /fX"arg" or /fXdigits or /fdigits.
                         Dim kind = If(i < text.Length AndAlso Char.IsLetter(text(i)), Char.ToLower(text(i)), " "c)
                         If kind <> " "c Then i += 1
                         Dim arg = ""
@@ -163,16 +150,15 @@ Namespace FarPoint.Win.Spread
                 Dim h = LineHeight(g, line)
                 For a = 0 To 2
                     If line(a).Font Is Nothing OrElse line(a).Text.ToString().Trim() = "" Then Continue For
-                    PrintText(g, line(a).Text.ToString(), line(a).Font, x, y, width, h,
-                              If(a = 0, CellHorizontalAlignment.Left, If(a = 1, CellHorizontalAlignment.Center, CellHorizontalAlignment.Right)))
+                    PrintText(g, line(a).Text.ToString(), line(a).Font, x, y, width, h, {CellHorizontalAlignment.Left, CellHorizontalAlignment.Center, CellHorizontalAlignment.Right}(a))
                 Next
                 y += h
             Next
         End Sub
 
         ''' <summary>
-        ''' Draws text in a box, cut to its width, at a measured point: printing under Mono places
-        ''' and clips text drawn into layout rectangles wrongly.
+        ''' Draws text in a box, cut to its width, at a measured point: Mono places and clips text
+        ''' drawn into layout rectangles wrongly when printing.
         ''' </summary>
         Private Shared Sub PrintText(g As Graphics, text As String, font As Font, x As Single, y As Single,
                                      w As Single, h As Single, alignment As CellHorizontalAlignment)
@@ -182,11 +168,8 @@ Namespace FarPoint.Win.Spread
                 text = text.Substring(0, text.Length - 1)
                 size = g.MeasureString(text, font)
             End While
-            If alignment = CellHorizontalAlignment.Center Then
-                x += (w - size.Width) / 2
-            ElseIf alignment = CellHorizontalAlignment.Right Then
-                x += w - size.Width
-            End If
+            If alignment = CellHorizontalAlignment.Center Then x += (w - size.Width) / 2
+            If alignment = CellHorizontalAlignment.Right Then x += w - size.Width
             g.DrawString(text, font, Brushes.Black, x, y + (h - size.Height) / 2)
         End Sub
 
@@ -196,8 +179,8 @@ Namespace FarPoint.Win.Spread
         End Function
 
         ''' <summary>
-        ''' The page less its margins, in points, worked out from the paper (hundredths of an inch):
-        ''' Mono gets MarginBounds wrong in landscape.
+        ''' The page less its margins, in points, from the paper size and margins (hundredths of an
+        ''' inch): Mono gets MarginBounds wrong in landscape.
         ''' </summary>
         Private Shared Function PrintArea(settings As PageSettings, margin As PrintMargin) As RectangleF
             Dim w = settings.PaperSize.Width, h = settings.PaperSize.Height
@@ -208,9 +191,9 @@ Namespace FarPoint.Win.Spread
         End Function
 
         ''' <summary>
-        ''' Saves the active sheet as a workbook: .xlsx as XSSF, any other name as HSSF (.xls). Unless
-        ''' includeHeaders is None the first row holds every column's header text; then come the rows
-        ''' up to the last one holding text, as text cells.
+        ''' Saves the active sheet as a workbook, .xlsx as XSSF and any other name as HSSF (.xls):
+        ''' unless includeHeaders is None a first row of every column's header text, then the rows up
+        ''' to the last one holding text, as text cells. Returns True.
         ''' </summary>
         Public Function SaveExcel(fileName As String, includeHeaders As IncludeHeaders) As Boolean
             Dim sheet = ActiveSheet
@@ -221,23 +204,18 @@ Namespace FarPoint.Win.Spread
                 book = New HSSFWorkbook()
             End If
             Dim ws = book.CreateSheet(WorkbookUtil.CreateSafeSheetName(If(String.IsNullOrEmpty(sheet.SheetName), "Sheet1", sheet.SheetName)))
-            Dim first = 0
-            If includeHeaders <> IncludeHeaders.None Then
-                Dim headerRow = ws.CreateRow(0)
-                For c = 0 To sheet.ColumnCount - 1
-                    headerRow.CreateCell(c).SetCellValue(sheet.HeaderText(c, False))
-                Next
-                first = 1
-            End If
+            Dim first = If(includeHeaders = IncludeHeaders.None, 0, 1)
+            Dim headerRow = If(first = 1, ws.CreateRow(0), Nothing)
+            For c = 0 To sheet.ColumnCount - 1
+                headerRow?.CreateCell(c).SetCellValue(sheet.HeaderText(c))
+                ws.SetColumnWidth(c, Math.Min(255 * 256, CInt(sheet.Columns.Get(c).Width * 256 / 7)))
+            Next
             For r = 0 To sheet.GetLastNonEmptyRow(NonEmptyItemFlag.Data)
                 Dim row = ws.CreateRow(first + r)
                 For c = 0 To sheet.ColumnCount - 1
                     Dim text = sheet.Cells(r, c).Text
                     If text <> "" Then row.CreateCell(c).SetCellValue(text)
                 Next
-            Next
-            For c = 0 To sheet.ColumnCount - 1
-                ws.SetColumnWidth(c, Math.Min(255 * 256, CInt(sheet.Columns.Get(c).Width * 256 / 7)))
             Next
             Using stream As New FileStream(fileName, FileMode.Create, FileAccess.Write)
                 book.Write(stream)

@@ -27,28 +27,13 @@ Namespace FarPoint.Win.Spread
             item.Owner = _owner
             _owner.SheetsChanged()
         End Sub
-
-        Protected Overrides Sub RemoveItem(index As Integer)
-            Me(index).Owner = Nothing
-            MyBase.RemoveItem(index)
-            _owner.SheetsChanged()
-        End Sub
-
-        Protected Overrides Sub ClearItems()
-            For Each sheet In Me
-                sheet.Owner = Nothing
-            Next
-            MyBase.ClearItems()
-            _owner.SheetsChanged()
-        End Sub
     End Class
 
     Partial Public Class FpSpread
         Inherits Control
         Implements ISupportInitialize
 
-        Private ReadOnly _vScroll As New VScrollBar
-        Private ReadOnly _hScroll As New HScrollBar
+        Private ReadOnly _vScroll As New VScrollBar, _hScroll As New HScrollBar
         Private _activeIndex As Integer
 
         Public Event CellClick As EventHandler(Of CellClickEventArgs)
@@ -91,7 +76,7 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        ' Viewport positions are not kept: the grid always scrolls as one viewport.
+        ' Viewports are not kept: the grid scrolls as one.
         Public Sub SetViewportLeftColumn(sheet As Integer, viewport As Integer, column As Integer)
         End Sub
 
@@ -102,28 +87,20 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Does what a mouse click does: makes (row, column) the active cell of the active sheet
-        ''' (a -1 index, as on a header, leaves that part unchanged) and raises CellClick.
+        ''' Does what a mouse click does: makes (row, column) the active sheet's active cell (a -1
+        ''' leaves that index as it is, as a header click does) and raises CellClick.
         ''' </summary>
         Public Sub PerformCellClick(row As Integer, column As Integer, Optional button As MouseButtons = MouseButtons.Left,
                                     Optional rowHeader As Boolean = False, Optional columnHeader As Boolean = False)
             Activate(row, column)
-            OnCellClick(New CellClickEventArgs(button, row, column, rowHeader, columnHeader))
+            RaiseEvent CellClick(Me, New CellClickEventArgs(button, row, column, rowHeader, columnHeader))
         End Sub
 
-        ''' <summary>Does what a double click does: as PerformCellClick, raising CellDoubleClick.</summary>
+        ''' <summary>Does what a double click does: as PerformCellClick, but raises CellDoubleClick.</summary>
         Public Sub PerformCellDoubleClick(row As Integer, column As Integer, Optional button As MouseButtons = MouseButtons.Left,
                                           Optional rowHeader As Boolean = False, Optional columnHeader As Boolean = False)
             Activate(row, column)
-            OnCellDoubleClick(New CellClickEventArgs(button, row, column, rowHeader, columnHeader))
-        End Sub
-
-        Protected Overridable Sub OnCellClick(e As CellClickEventArgs)
-            RaiseEvent CellClick(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnCellDoubleClick(e As CellClickEventArgs)
-            RaiseEvent CellDoubleClick(Me, e)
+            RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(button, row, column, rowHeader, columnHeader))
         End Sub
 
         Private Sub Activate(row As Integer, column As Integer)
@@ -147,7 +124,7 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>
         ''' Hiding the active sheet activates the next visible one; showing a sheet while the active
-        ''' one is hidden activates the shown one.
+        ''' one is hidden activates the one shown.
         ''' </summary>
         Friend Sub SheetVisibleChanged(sheet As SheetView)
             Dim active = ActiveSheet
@@ -192,12 +169,8 @@ Namespace FarPoint.Win.Spread
             Return Math.Max(36, TextRenderer.MeasureText(sheet.RowCount.ToString(), HeaderFont(sheet.RowHeader.DefaultStyle)).Width + 10)
         End Function
 
-        Private Function VisibleColumns(sheet As SheetView) As List(Of Integer)
-            Dim list As New List(Of Integer)
-            For c = 0 To sheet.ColumnCount - 1
-                If sheet.Columns.Get(c).Visible Then list.Add(c)
-            Next
-            Return list
+        Private Shared Function VisibleColumns(sheet As SheetView) As List(Of Integer)
+            Return Enumerable.Range(0, sheet.ColumnCount).Where(Function(c) sheet.Columns.Get(c).Visible).ToList()
         End Function
 
         Private ReadOnly Property CellsArea As Rectangle
@@ -221,21 +194,21 @@ Namespace FarPoint.Win.Spread
             If sheet IsNot Nothing Then
                 rows = sheet.RowCount
                 fit = Math.Max(1, (CellsArea.Height - ColumnHeaderHeight(sheet)) \ RowHeight(sheet))
-                Dim cols = VisibleColumns(sheet)
-                Dim room = CellsArea.Width - RowHeaderWidth(sheet), used = 0
+                ' The last columns that fit side by side decide how far left the view can go.
+                Dim cols = VisibleColumns(sheet), room = CellsArea.Width - RowHeaderWidth(sheet)
                 maxLeft = cols.Count
-                While maxLeft > 0 AndAlso used + sheet.Columns.Get(cols(maxLeft - 1)).Width <= room
+                While maxLeft > 0 AndAlso room >= sheet.Columns.Get(cols(maxLeft - 1)).Width
                     maxLeft -= 1
-                    used += CInt(sheet.Columns.Get(cols(maxLeft)).Width)
+                    room -= CInt(sheet.Columns.Get(cols(maxLeft)).Width)
                 End While
                 maxLeft = Math.Min(maxLeft, Math.Max(0, cols.Count - 1))
             End If
             Dim maxTop = Math.Max(0, rows - fit)
-            If _vScroll.Value > maxTop Then _vScroll.Value = maxTop
+            _vScroll.Value = Math.Min(_vScroll.Value, maxTop)
             _vScroll.Maximum = maxTop + fit - 1
             _vScroll.LargeChange = fit
             _vScroll.Enabled = maxTop > 0
-            If _hScroll.Value > maxLeft Then _hScroll.Value = maxLeft
+            _hScroll.Value = Math.Min(_hScroll.Value, maxLeft)
             _hScroll.Maximum = maxLeft
             _hScroll.LargeChange = 1
             _hScroll.Enabled = maxLeft > 0
@@ -244,17 +217,14 @@ Namespace FarPoint.Win.Spread
         ' ---- Painting ----
 
         Private Shared Function Pick(ParamArray colors As Color()) As Color
-            For Each c In colors
-                If Not c.IsEmpty Then Return c
-            Next
-            Return Color.Empty
+            Return colors.FirstOrDefault(Function(c) Not c.IsEmpty)
         End Function
 
-        Friend Shared Function TextFormat(alignment As CellHorizontalAlignment) As StringFormat
-            Dim f As New StringFormat(StringFormatFlags.NoWrap) With {.LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.Character}
-            f.Alignment = If(alignment = CellHorizontalAlignment.Center, StringAlignment.Center,
-                             If(alignment = CellHorizontalAlignment.Right, StringAlignment.Far, StringAlignment.Near))
-            Return f
+        Private Shared Function TextFormat(alignment As CellHorizontalAlignment) As StringFormat
+            Return New StringFormat(StringFormatFlags.NoWrap) With {
+                .LineAlignment = StringAlignment.Center,
+                .Alignment = If(alignment = CellHorizontalAlignment.Center, StringAlignment.Center,
+                                If(alignment = CellHorizontalAlignment.Right, StringAlignment.Far, StringAlignment.Near))}
         End Function
 
         Private Sub DrawHeaderCell(g As Graphics, r As Rectangle, text As String, style As CellStyle, skin As SheetSkin)
@@ -268,89 +238,76 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Dim g = e.Graphics
-            Dim sheet = ActiveSheet
+            Dim g = e.Graphics, sheet = ActiveSheet
             If sheet Is Nothing OrElse Not sheet.Visible Then g.Clear(BackColor) : Return
             Dim skin = If(sheet.ActiveSkin, DefaultSkins.Classic)
             g.Clear(Pick(skin.BackColor, BackColor))
-            Dim area = CellsArea
-            g.SetClip(area)
+            Dim area = CellsArea, cols = VisibleColumns(sheet), font = CellFont(sheet)
             Dim rowH = RowHeight(sheet), headH = ColumnHeaderHeight(sheet), rhW = RowHeaderWidth(sheet)
-            Dim cols = VisibleColumns(sheet)
             Dim firstCol = Math.Min(_hScroll.Value, cols.Count)
-            Dim font = CellFont(sheet)
-            Dim gridPen As New Pen(Pick(skin.GridLineColor, Color.LightGray))
-            Dim showGrid = skin.GridLines <> GridLines.None
+            g.SetClip(area)
 
             DrawHeaderCell(g, New Rectangle(0, 0, rhW, headH), "", sheet.SheetCornerStyle, skin)
             Dim x = rhW
             For i = firstCol To cols.Count - 1
                 If x >= area.Right Then Exit For
                 Dim w = CInt(sheet.Columns.Get(cols(i)).Width)
-                DrawHeaderCell(g, New Rectangle(x, 0, w, headH), sheet.HeaderText(cols(i), True), sheet.ColumnHeader.DefaultStyle, skin)
+                DrawHeaderCell(g, New Rectangle(x, 0, w, headH), sheet.HeaderText(cols(i)), sheet.ColumnHeader.DefaultStyle, skin)
                 x += w
             Next
             Dim right = x
 
-            Dim y = headH
-            For r = _vScroll.Value To sheet.RowCount - 1
-                If y >= area.Bottom Then Exit For
-                DrawHeaderCell(g, New Rectangle(0, y, rhW, rowH), (r + 1).ToString(), sheet.RowHeader.DefaultStyle, skin)
-                x = rhW
-                For i = firstCol To cols.Count - 1
-                    If x >= area.Right Then Exit For
-                    Dim column = sheet.Columns.Get(cols(i))
-                    Dim w = CInt(column.Width)
-                    Dim cell = sheet.Cells(r, cols(i))
-                    Dim rect As New Rectangle(x, y, w, rowH)
-                    Using back As New SolidBrush(Pick(cell.BackColor, sheet.DefaultStyle.BackColor, skin.CellBackColor, Color.White)),
-                          fore As New SolidBrush(Pick(cell.ForeColor, sheet.DefaultStyle.ForeColor, skin.CellForeColor, ForeColor)),
-                          fmt = TextFormat(column.HorizontalAlignment)
-                        g.FillRectangle(back, rect)
-                        Dim text = cell.Text
-                        If text <> "" Then g.DrawString(text, font, fore, New RectangleF(x + 2, y, w - 4, rowH), fmt)
-                    End Using
-                    If showGrid Then
-                        g.DrawLine(gridPen, x + w - 1, y, x + w - 1, y + rowH - 1)
-                        g.DrawLine(gridPen, x, y + rowH - 1, x + w - 1, y + rowH - 1)
+            Using gridPen As New Pen(Pick(skin.GridLineColor, Color.LightGray))
+                Dim y = headH
+                For r = _vScroll.Value To sheet.RowCount - 1
+                    If y >= area.Bottom Then Exit For
+                    DrawHeaderCell(g, New Rectangle(0, y, rhW, rowH), (r + 1).ToString(), sheet.RowHeader.DefaultStyle, skin)
+                    x = rhW
+                    For i = firstCol To cols.Count - 1
+                        If x >= area.Right Then Exit For
+                        Dim column = sheet.Columns.Get(cols(i)), w = CInt(column.Width), cell = sheet.Cells(r, cols(i))
+                        Using back As New SolidBrush(Pick(cell.BackColor, sheet.DefaultStyle.BackColor, skin.CellBackColor, Color.White)),
+                              fore As New SolidBrush(Pick(cell.ForeColor, sheet.DefaultStyle.ForeColor, skin.CellForeColor, ForeColor)),
+                              fmt = TextFormat(column.HorizontalAlignment)
+                            g.FillRectangle(back, x, y, w, rowH)
+                            g.DrawString(cell.Text, font, fore, New RectangleF(x + 2, y, w - 4, rowH), fmt)
+                        End Using
+                        If skin.GridLines <> GridLines.None Then
+                            g.DrawLine(gridPen, x + w - 1, y, x + w - 1, y + rowH - 1)
+                            g.DrawLine(gridPen, x, y + rowH - 1, x + w - 1, y + rowH - 1)
+                        End If
+                        If r = sheet.ActiveRowIndex AndAlso cols(i) = sheet.ActiveColumnIndex AndAlso sheet.OperationMode <> OperationMode.RowMode Then
+                            g.DrawRectangle(Pens.Black, x, y, w - 2, rowH - 2)
+                        End If
+                        x += w
+                    Next
+                    If r = sheet.ActiveRowIndex AndAlso sheet.OperationMode = OperationMode.RowMode Then
+                        Using highlight As New SolidBrush(Color.FromArgb(70, SystemColors.Highlight))
+                            g.FillRectangle(highlight, rhW, y, right - rhW, rowH - 1)
+                        End Using
                     End If
-                    If r = sheet.ActiveRowIndex AndAlso cols(i) = sheet.ActiveColumnIndex AndAlso sheet.OperationMode <> OperationMode.RowMode Then
-                        g.DrawRectangle(Pens.Black, x, y, w - 2, rowH - 2)
-                    End If
-                    x += w
+                    y += rowH
                 Next
-                If r = sheet.ActiveRowIndex AndAlso sheet.OperationMode = OperationMode.RowMode Then
-                    Using hi As New SolidBrush(Color.FromArgb(70, SystemColors.Highlight))
-                        g.FillRectangle(hi, rhW, y, right - rhW, rowH - 1)
-                    End Using
-                End If
-                y += rowH
-            Next
-            gridPen.Dispose()
+            End Using
         End Sub
 
         ' ---- Mouse ----
 
-        ''' <summary>Finds the cell under p; -1 for the row or column where p is on a header.</summary>
+        ''' <summary>Finds the cell under p: row or column -1 where p is on a header.</summary>
         Private Function HitTest(p As Point, ByRef row As Integer, ByRef column As Integer) As Boolean
             Dim sheet = ActiveSheet
             If sheet Is Nothing OrElse Not sheet.Visible OrElse Not CellsArea.Contains(p) Then Return False
-            Dim headH = ColumnHeaderHeight(sheet), rhW = RowHeaderWidth(sheet)
+            Dim headH = ColumnHeaderHeight(sheet), x = RowHeaderWidth(sheet), cols = VisibleColumns(sheet)
             column = -1
-            If p.X >= rhW Then
-                Dim cols = VisibleColumns(sheet), x = rhW
+            If p.X >= x Then
                 For i = _hScroll.Value To cols.Count - 1
                     x += CInt(sheet.Columns.Get(cols(i)).Width)
                     If p.X < x Then column = cols(i) : Exit For
                 Next
                 If column < 0 Then Return False
             End If
-            row = -1
-            If p.Y >= headH Then
-                row = _vScroll.Value + (p.Y - headH) \ RowHeight(sheet)
-                If row >= sheet.RowCount Then Return False
-            End If
-            Return True
+            row = If(p.Y < headH, -1, _vScroll.Value + (p.Y - headH) \ RowHeight(sheet))
+            Return row < sheet.RowCount
         End Function
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
@@ -371,8 +328,7 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            Dim top = _vScroll.Value - e.Delta \ 40
-            _vScroll.Value = Math.Max(0, Math.Min(top, _vScroll.Maximum - _vScroll.LargeChange + 1))
+            _vScroll.Value = Math.Max(0, Math.Min(_vScroll.Value - e.Delta \ 40, _vScroll.Maximum - _vScroll.LargeChange + 1))
         End Sub
     End Class
 

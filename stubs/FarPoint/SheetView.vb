@@ -1,5 +1,5 @@
-' Stand-in for FarPoint Spread, written for this project from its callers only: a sheet is a
-' store of cells (text, back and fore colour) with its columns, headers, styles and PrintInfo.
+' Stand-in for FarPoint Spread, written for this project from its callers only: a sheet is a store
+' of cells (value, back and fore colour) with its columns, headers, styles and PrintInfo.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports FarPoint.Win.Spread.Model
@@ -12,63 +12,55 @@ Namespace FarPoint.Win.Spread
         Public ForeColor As Color
     End Class
 
-    ''' <summary>Rows of cells, each row a map from column to cell; rows grow on write.</summary>
+    ''' <summary>Rows of cells, each a map from column to cell. Rows are made on first write.</summary>
     Friend Class CellStore
         Private ReadOnly _rows As New List(Of Dictionary(Of Integer, CellData))
-        Friend Changed As Action
+        Public Changed As Action
 
-        Friend Function Find(row As Integer, column As Integer) As CellData
-            Dim cell As CellData = Nothing
-            If row >= 0 AndAlso row < _rows.Count Then _rows(row).TryGetValue(column, cell)
-            Return cell
-        End Function
-
-        ''' <summary>Applies change to every cell of the range (negative indexes are skipped).</summary>
-        Friend Sub Update(r1 As Integer, c1 As Integer, r2 As Integer, c2 As Integer, change As Action(Of CellData))
-            For r = Math.Max(0, Math.Min(r1, r2)) To Math.Max(r1, r2)
-                While _rows.Count <= r
-                    _rows.Add(New Dictionary(Of Integer, CellData))
-                End While
-                For c = Math.Max(0, Math.Min(c1, c2)) To Math.Max(c1, c2)
-                    Dim cell As CellData = Nothing
-                    If Not _rows(r).TryGetValue(c, cell) Then
-                        cell = New CellData
-                        _rows(r)(c) = cell
-                    End If
-                    change(cell)
-                Next
-            Next
-            Changed?.Invoke()
-        End Sub
-
-        Friend ReadOnly Property StoredRowCount As Integer
+        Public ReadOnly Property Count As Integer
             Get
                 Return _rows.Count
             End Get
         End Property
 
-        Friend Sub RemoveRows(row As Integer, count As Integer)
-            If row < 0 OrElse row >= _rows.Count OrElse count <= 0 Then Return
-            _rows.RemoveRange(row, Math.Min(count, _rows.Count - row))
+        Public Function Find(row As Integer, column As Integer) As CellData
+            Dim cell As CellData = Nothing
+            If row >= 0 AndAlso row < _rows.Count Then _rows(row).TryGetValue(column, cell)
+            Return cell
+        End Function
+
+        ''' <summary>Applies change to each cell from (r1, c1) to (r2, c2); negative indexes are skipped.</summary>
+        Public Sub Update(r1 As Integer, c1 As Integer, r2 As Integer, c2 As Integer, change As Action(Of CellData))
+            For r = Math.Max(0, Math.Min(r1, r2)) To Math.Max(r1, r2)
+                While _rows.Count <= r
+                    _rows.Add(New Dictionary(Of Integer, CellData))
+                End While
+                For c = Math.Max(0, Math.Min(c1, c2)) To Math.Max(c1, c2)
+                    If Not _rows(r).ContainsKey(c) Then _rows(r)(c) = New CellData
+                    change(_rows(r)(c))
+                Next
+            Next
+            Changed?.Invoke()
         End Sub
 
-        Friend Sub Clear(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer, dataOnly As Boolean)
+        Public Sub RemoveRows(row As Integer, count As Integer)
+            If row >= 0 AndAlso row < _rows.Count AndAlso count > 0 Then _rows.RemoveRange(row, Math.Min(count, _rows.Count - row))
+        End Sub
+
+        Public Sub Clear(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer, dataOnly As Boolean)
             For r = Math.Max(0, row) To CInt(Math.Min(CLng(row) + rowCount, _rows.Count)) - 1
                 For c = column To column + columnCount - 1
-                    If dataOnly Then
-                        Dim cell = Find(r, c)
-                        If cell IsNot Nothing Then cell.Value = Nothing
-                    Else
+                    If Not dataOnly Then
                         _rows(r).Remove(c)
+                    ElseIf _rows(r).ContainsKey(c) Then
+                        _rows(r)(c).Value = Nothing
                     End If
                 Next
             Next
         End Sub
     End Class
 
-    ''' <summary>
-    ''' One cell, or a range of cells: getters read its first cell, setters write every cell.
-    ''' </summary>
+    ''' <summary>A cell, or a range of cells: getters read its first cell, setters write them all.</summary>
     Public Class Cell
         Private ReadOnly _store As CellStore
         Private ReadOnly _r1, _c1, _r2, _c2 As Integer
@@ -77,45 +69,47 @@ Namespace FarPoint.Win.Spread
             _store = store : _r1 = r1 : _c1 = c1 : _r2 = r2 : _c2 = c2
         End Sub
 
-        Private ReadOnly Property First As CellData
-            Get
-                Return If(_store.Find(_r1, _c1), New CellData)
-            End Get
-        End Property
+        Private Function First() As CellData
+            Return If(_store.Find(_r1, _c1), New CellData)
+        End Function
+
+        Private Sub SetAll(change As Action(Of CellData))
+            _store.Update(_r1, _c1, _r2, _c2, change)
+        End Sub
 
         Public Property Value As Object
             Get
-                Return First.Value
+                Return First().Value
             End Get
             Set(value As Object)
-                _store.Update(_r1, _c1, _r2, _c2, Sub(d) d.Value = value)
+                SetAll(Sub(d) d.Value = value)
             End Set
         End Property
 
         Public Property Text As String
             Get
-                Return If(Convert.ToString(First.Value), "")
+                Return Convert.ToString(First().Value)
             End Get
             Set(value As String)
-                _store.Update(_r1, _c1, _r2, _c2, Sub(d) d.Value = value)
+                SetAll(Sub(d) d.Value = value)
             End Set
         End Property
 
         Public Property BackColor As Color
             Get
-                Return First.BackColor
+                Return First().BackColor
             End Get
             Set(value As Color)
-                _store.Update(_r1, _c1, _r2, _c2, Sub(d) d.BackColor = value)
+                SetAll(Sub(d) d.BackColor = value)
             End Set
         End Property
 
         Public Property ForeColor As Color
             Get
-                Return First.ForeColor
+                Return First().ForeColor
             End Get
             Set(value As Color)
-                _store.Update(_r1, _c1, _r2, _c2, Sub(d) d.ForeColor = value)
+                SetAll(Sub(d) d.ForeColor = value)
             End Set
         End Property
     End Class
@@ -203,7 +197,7 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        ''' <summary>Hiding the active sheet makes the next visible one active (see FpSpread).</summary>
+        ''' <summary>Hiding the active sheet activates the next visible one (see FpSpread).</summary>
         Public Property Visible As Boolean
             Get
                 Return _visible
@@ -217,13 +211,9 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Back to an empty sheet with default settings.</summary>
         Public Sub Reset()
             _store.RemoveRows(0, Integer.MaxValue)
-            _rowCount = 0 : _columnCount = 0
-            ActiveRowIndex = 0 : ActiveColumnIndex = 0
-            SheetName = "Sheet1"
-            ActiveSkin = Nothing
-            ReferenceStyle = ReferenceStyle.A1
-            OperationMode = OperationMode.Normal
-            FrozenColumnCount = 0 : FrozenRowCount = 0
+            _rowCount = 0 : _columnCount = 0 : ActiveRowIndex = 0 : ActiveColumnIndex = 0
+            SheetName = "Sheet1" : ActiveSkin = Nothing : ReferenceStyle = ReferenceStyle.A1
+            OperationMode = OperationMode.Normal : FrozenColumnCount = 0 : FrozenRowCount = 0
             Columns = New Bands(Of Column)
             ColumnHeader = New SheetHeader : RowHeader = New SheetHeader
             ColumnFooter = New SheetHeader : FilterBar = New SheetHeader
@@ -246,15 +236,15 @@ Namespace FarPoint.Win.Spread
             RowCount = _rowCount - count
         End Sub
 
-        ''' <summary>Empties the cells of the range; dataOnly keeps their colours. Empty ranges do nothing.</summary>
+        ''' <summary>Empties the cells of the range (dataOnly keeps their colours); an empty range does nothing.</summary>
         Public Sub ClearRange(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer, dataOnly As Boolean)
             _store.Clear(row, column, rowCount, columnCount, dataOnly)
             Owner?.SheetChanged(Me, False)
         End Sub
 
-        ''' <summary>The last row (below RowCount) with a non-blank cell text, or -1.</summary>
+        ''' <summary>The last row below RowCount with a non-blank cell text, or -1.</summary>
         Public Function GetLastNonEmptyRow(flag As NonEmptyItemFlag) As Integer
-            For r = Math.Min(_rowCount, _store.StoredRowCount) - 1 To 0 Step -1
+            For r = Math.Min(_rowCount, _store.Count) - 1 To 0 Step -1
                 For c = 0 To _columnCount - 1
                     If Cells(r, c).Text.Trim() <> "" Then Return r
                 Next
@@ -262,21 +252,10 @@ Namespace FarPoint.Win.Spread
             Return -1
         End Function
 
-        ''' <summary>
-        ''' The column header's text: ColumnHeader cell (0, column), else the column's Label, else
-        ''' (when withDefault) its letter or, in R1C1 style, its number.
-        ''' </summary>
-        Friend Function HeaderText(column As Integer, withDefault As Boolean) As String
+        ''' <summary>A column's header text: ColumnHeader cell (0, column), else the column's Label.</summary>
+        Friend Function HeaderText(column As Integer) As String
             Dim text = ColumnHeader.Cells(0, column).Text
-            If text = "" Then text = Columns.Get(column).Label
-            If text <> "" OrElse Not withDefault Then Return text
-            If ReferenceStyle = ReferenceStyle.R1C1 Then Return (column + 1).ToString()
-            Dim n = column + 1
-            While n > 0
-                text = ChrW(AscW("A"c) + (n - 1) Mod 26) & text
-                n = (n - 1) \ 26
-            End While
-            Return text
+            Return If(text = "", Columns.Get(column).Label, text)
         End Function
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

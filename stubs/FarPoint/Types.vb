@@ -1,19 +1,16 @@
-' Stand-in for FarPoint Spread, written for this project from its callers only: the enums, style,
-' skin, column and print-layout objects its forms set. Most of them only keep their values.
+' Stand-in for FarPoint Spread, written for this project from its callers only: the enums, styles,
+' skin, columns, print settings and event arguments its forms use. Most only keep their values.
 Imports System.Collections.ObjectModel
 Imports System.Drawing
 Imports System.Windows.Forms
 
 Namespace FarPoint.Win
-
     Public Enum VisualStyles
         Auto
     End Enum
-
 End Namespace
 
 Namespace FarPoint.Win.Spread.Model
-
     Public Enum ReferenceStyle
         A1
         R1C1
@@ -27,20 +24,17 @@ Namespace FarPoint.Win.Spread.Model
         Row
     End Enum
 
-    ''' <summary>Which header row SaveExcel writes: None writes only the data.</summary>
+    ''' <summary>Whether SaveExcel writes a first row of column header texts.</summary>
     Public Enum IncludeHeaders
         None
         ColumnHeadersCustomOnly
     End Enum
-
 End Namespace
 
 Namespace FarPoint.Win.Spread.CellType
-
-    ''' <summary>Plain text cells; every cell of this stand-in is shown as text.</summary>
+    ''' <summary>Plain text cells (every cell here is shown as text).</summary>
     Public Class TextCellType
     End Class
-
 End Namespace
 
 Namespace FarPoint.Win.Spread
@@ -62,9 +56,9 @@ Namespace FarPoint.Win.Spread
         Both
     End Enum
 
+    ''' <summary>In RowMode the whole active row is highlighted.</summary>
     Public Enum OperationMode
         Normal
-        ''' <summary>The whole active row is shown highlighted.</summary>
         RowMode
     End Enum
 
@@ -87,7 +81,7 @@ Namespace FarPoint.Win.Spread
         Current
     End Enum
 
-    ''' <summary>A style: the grid draws BackColor, ForeColor and Font when they are set.</summary>
+    ''' <summary>A style; the grid draws its BackColor, ForeColor and Font when set.</summary>
     Public Class CellStyle
         Public Property BackColor As Color
         Public Property ForeColor As Color
@@ -100,9 +94,8 @@ Namespace FarPoint.Win.Spread
     End Class
 
     ''' <summary>
-    ''' A sheet's colour scheme. The grid draws GridLineColor, GridLines and, where the sheet's own
-    ''' styles leave them unset, the cell and header colours; the trailing appearance flags and
-    ''' style names are only kept.
+    ''' A sheet's colours: the grid draws these where the sheet's styles leave a colour unset.
+    ''' The other arguments (footer and selection colours, flags, style names) are only accepted.
     ''' </summary>
     Public Class SheetSkin
         Public ReadOnly Property Name As String
@@ -112,13 +105,7 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property GridLineColor As Color
         Public ReadOnly Property GridLines As GridLines
         Public ReadOnly Property HeaderBackColor As Color
-        Public ReadOnly Property FooterBackColor As Color
         Public ReadOnly Property HeaderForeColor As Color
-        Public ReadOnly Property FooterForeColor As Color
-        Public ReadOnly Property SelectionBackColor As Color
-        Public ReadOnly Property SelectionForeColor As Color
-        Public ReadOnly Property ExtraColors As Color()
-        Public ReadOnly Property FlagsAndStyleNames As Object()
 
         Public Sub New(name As String, backColor As Color, cellBackColor As Color, cellForeColor As Color,
                        gridLineColor As Color, gridLines As GridLines, headerBackColor As Color,
@@ -128,24 +115,18 @@ Namespace FarPoint.Win.Spread
             Me.Name = name : Me.BackColor = backColor
             Me.CellBackColor = cellBackColor : Me.CellForeColor = cellForeColor
             Me.GridLineColor = gridLineColor : Me.GridLines = gridLines
-            Me.HeaderBackColor = headerBackColor : Me.FooterBackColor = footerBackColor
-            Me.HeaderForeColor = headerForeColor : Me.FooterForeColor = footerForeColor
-            Me.SelectionBackColor = selectionBackColor : Me.SelectionForeColor = selectionForeColor
-            ExtraColors = {extraColor1, extraColor2}
-            Me.FlagsAndStyleNames = flagsAndStyleNames
+            Me.HeaderBackColor = headerBackColor : Me.HeaderForeColor = headerForeColor
         End Sub
     End Class
 
     Public NotInheritable Class DefaultSkins
-        Private Sub New()
-        End Sub
-
         Public Shared ReadOnly Property Classic As New SheetSkin("Classic", SystemColors.AppWorkspace, Color.White,
-            Color.Black, Color.Silver, GridLines.Both, SystemColors.Control, SystemColors.Control, Color.Black,
-            Color.Black, SystemColors.Highlight, SystemColors.HighlightText, Color.Empty, Color.Empty)
+            Color.Black, Color.Silver, GridLines.Both, SystemColors.Control, SystemColors.Control,
+            SystemColors.ControlText, SystemColors.ControlText, SystemColors.Highlight, SystemColors.HighlightText,
+            Color.Empty, Color.Empty)
     End Class
 
-    ''' <summary>A column of a sheet or of one of its headers; Width is in pixels.</summary>
+    ''' <summary>A column of a sheet or of a header; Width in pixels.</summary>
     Public Class Column
         Public Property Width As Single = 64
         Public Property Visible As Boolean = True
@@ -159,14 +140,13 @@ Namespace FarPoint.Win.Spread
         Public Property VisualStyles As VisualStyles
     End Class
 
-    ''' <summary>A row of a header; Height is in pixels, 0 meaning the grid's default.</summary>
+    ''' <summary>A row of a header; Height in pixels, 0 for the grid's default.</summary>
     Public Class Row
         Public Property Height As Single
-        Public Property Resizable As Boolean = True
         Public Property VisualStyles As VisualStyles
     End Class
 
-    ''' <summary>Columns or rows: Get(i) makes the i-th on first use; Default holds the shared settings.</summary>
+    ''' <summary>Columns or rows: Get(i) makes the i-th on first use; Default holds shared settings.</summary>
     Public Class Bands(Of T As New)
         Private ReadOnly _items As New List(Of T)
         Public ReadOnly Property [Default] As New T
@@ -179,7 +159,7 @@ Namespace FarPoint.Win.Spread
         End Function
     End Class
 
-    ''' <summary>A header or footer area of a sheet (its own cells, rows, columns and style).</summary>
+    ''' <summary>A header or footer band of a sheet: its own cells, rows, columns and style.</summary>
     Public Class SheetHeader
         Public ReadOnly Property Cells As New Cells(New CellStore)
         Public ReadOnly Property Rows As New Bands(Of Row)
@@ -187,6 +167,7 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property DefaultStyle As New CellStyle
     End Class
 
+    ''' <summary>Page margins in hundredths of an inch.</summary>
     Public Class PrintMargin
         Public Property Left As Integer = 50
         Public Property Right As Integer = 50
@@ -195,16 +176,16 @@ Namespace FarPoint.Win.Spread
     End Class
 
     ''' <summary>
-    ''' How PrintSheet lays a sheet out. Margins and heights are in hundredths of an inch; Header and
-    ''' Footer take /-codes (/l /c /r place text, /n breaks the line, /p and /pc give the page number
-    ''' and count, // is a slash, /fn"name" /fz"size" /fb1 /fu1 set the font, /fs and /f1-style codes
-    ''' are ignored). UseMax prints rows only up to the last one holding text.
+    ''' How PrintSheet lays out a sheet. Header takes /-codes: /l /c /r place the text after them
+    ''' left, centre or right, /n starts a line, /p and /pc give the page number and count, // is a
+    ''' slash, /fn"name" /fz"size" /fb1 /fu1 set the font; other /f codes are dropped. HeaderHeight is
+    ''' a minimum, in hundredths of an inch. UseMax prints rows up to the last one holding text.
+    ''' Footer, ShowBorder and the smart-print rules are only kept: columns always scale to the page.
     ''' </summary>
     Public Class PrintInfo
         Public Property Header As String = ""
         Public Property Footer As String = ""
         Public Property HeaderHeight As Integer
-        Public Property FooterHeight As Integer
         Public Property Orientation As PrintOrientation
         Public Property Margin As New PrintMargin
         Public Property ShowBorder As Boolean = True
@@ -214,7 +195,6 @@ Namespace FarPoint.Win.Spread
         Public Property PrintType As PrintType
     End Class
 
-    ''' <summary>Smart-print rules are kept only; PrintSheet always scales columns to the page width.</summary>
     Public MustInherit Class SmartPrintRule
         Public ReadOnly Property ResetOption As ResetOption
 
@@ -254,9 +234,8 @@ Namespace FarPoint.Win.Spread
     End Class
 
     ''' <summary>
-    ''' A click on the grid. Row and Column are -1 where the click was on a header: a row-header
-    ''' click has RowHeader True, Row set and Column -1; a column-header click has ColumnHeader True,
-    ''' Column set and Row -1.
+    ''' A click on the grid. On a row header RowHeader is True, Row is set and Column is -1; on a
+    ''' column header ColumnHeader is True, Column is set and Row is -1.
     ''' </summary>
     Public Class CellClickEventArgs
         Inherits EventArgs
