@@ -20,6 +20,7 @@ start)
       --bind-address=127.0.0.1 --pid-file="$DB/run/mariadbd.pid" --character-set-server=utf8mb4 \
       --collation-server=utf8mb4_general_ci >"$DB/mariadbd.log" 2>&1 &
     for i in $(seq 60); do client -e "SELECT 1" >/dev/null 2>&1 && break; sleep 0.5; done
+    client -e "SELECT 1" >/dev/null 2>&1 || { tail -5 "$DB/mariadbd.log"; exit 1; }
   fi
   if [ "$fresh" = 1 ]; then
     client -e "CREATE USER 'callato'@'127.0.0.1' IDENTIFIED BY 'callato'; GRANT ALL ON *.* TO 'callato'@'127.0.0.1';
