@@ -1,29 +1,4 @@
-Imports pelnodexVarSetup.modVariable
-
 Namespace pelnodexModCommon
-
-    ''' <summary>
-    ''' Stand-in for the certificate sign-in that goes before each web-service call. The sign-in
-    ''' service itself is not rebuilt here: this reads the certificate login from server setup
-    ''' 00/079 and 00/080, as the approval list does, and lets the call go on.
-    ''' </summary>
-    Public Class CertificationLoginManager
-        Implements IDisposable
-
-        Private loginId As String
-        Private loginPassword As String
-
-        Public Function TryLogin() As Boolean
-            loginId = ServerSetupRead("00", "079")
-            loginPassword = ServerSetupRead("00", "080")
-            Return True
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            loginId = Nothing
-            loginPassword = Nothing
-        End Sub
-    End Class
 
     ''' <summary>
     ''' The desk's patient rules.
