@@ -84,15 +84,13 @@ Public Class CareListTests
     Public Sub ChartBoxPadsTheNumberAndShowsThePatientAndClearsAnUnknownChart()
         frm = OpenList()
         frm.chkAll.Checked = False
-        Dim pressEnter = Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-            Invoke(frm.txtChart, {New KeyEventArgs(Keys.Enter)})
         frm.txtChart.Text = "2"
-        pressEnter()
+        PressKey(frm.txtChart, Keys.Enter)
         Assert.Equal("00000002", frm.txtChart.Text)
         Assert.Equal("이영희", frm.lblSuname.Text)
 
         frm.txtChart.Text = "77"
-        pressEnter()
+        PressKey(frm.txtChart, Keys.Enter)
         Assert.Equal("", frm.txtChart.Text)
     End Sub
 
@@ -100,18 +98,16 @@ Public Class CareListTests
     Public Sub ChartButtonSearchesPatientsByNameAndReturnsTheChosenOne()
         frm = OpenList()
         frm.chkAll.Checked = False
-        Dim press = Sub(f As Form, key As Keys) GetType(Form).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-            Invoke(f, {New KeyEventArgs(key)})
         Dim choose = Function(typed As String, key As Keys) WithDialogs(
             Sub() frm.txtChart.Controls.OfType(Of Button)().First().PerformClick(),
             Function(f)
                 f.ActiveControl = f.Controls("txtFind")
                 f.ActiveControl.Text = typed
-                press(f, Keys.Enter)
+                PressKey(f, Keys.Enter)
                 Dim list = CType(f.Controls("lstWj"), ListView)
                 Assert.Equal(1, list.Items.Count)
                 f.ActiveControl = list
-                press(f, key)
+                PressKey(f, key)
                 Return False
             End Function)
 

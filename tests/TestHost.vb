@@ -77,11 +77,10 @@ Public Module TestHost
     ''' An outpatient claim of business unit 01 (gubun 1 approved, with an approval number).
     ''' </summary>
     Public Sub AddClaim(chart As String, ymd As String, gubun As String, bon As Double, Optional admNumber As String = "")
-        Dim r As New Dictionary(Of String, String) From {{"00000001", "김민수8001011234567"}, {"00000002", "이영희9002022345678"}, {"00000003", "박철수7503031234561"}}
         Exec("INSERT INTO nmessage4 (msg4_saup, msg4_weibgu, msg4_chart, msg4_yuhyung, msg4_jinchal, msg4_ymd, msg4_gubun, msg4_jumin, msg4_suname, msg4_jongbl, " &
              "msg4_bonkumak, msg4_dmdkumak, msg4_skcode, msg4_admnumber, msg4_admbonkumak, msg4_admdmdkumak, msg4_admskcode) " &
-             "VALUES ('01', '2', @p0, '05', 'D01', @p1, @p2, @p3, @p4, '1', @p5, 5000, 'J00', @p6, @p5, 5000, 'J00')",
-             chart, ymd, gubun, r(chart).Substring(3), r(chart).Substring(0, 3), bon, admNumber)
+             "VALUES ('01', '2', @p0, '05', 'D01', @p1, @p2, (SELECT wj_jumin FROM wj WHERE wj_chart = @p0), (SELECT wj_suname FROM wj WHERE wj_chart = @p0), '1', " &
+             "@p3, 5000, 'J00', @p4, @p3, 5000, 'J00')", chart, ymd, gubun, bon, admNumber)
     End Sub
 
     ''' <summary>
@@ -133,6 +132,13 @@ Public Module TestHost
         End Try
         Return texts
     End Function
+
+    ''' <summary>
+    ''' Raises a control's KeyDown as a key press would.
+    ''' </summary>
+    Public Sub PressKey(c As Control, key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
+    End Sub
 
     ''' <summary>
     ''' The texts of a sheet's rows, cells joined by "|".
