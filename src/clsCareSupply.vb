@@ -112,9 +112,9 @@ Public Class clsCareSupply
     End Function
 
     ''' <summary>
-    ''' Desk eligibility check for a known patient. It returns record 1 of the response together
-    ''' with whether the patient check passed. Throws on a service error, and throws the walk-in
-    ''' message when carePatientCheck rejects the result.
+    ''' Desk eligibility check for a known patient. It returns the record whose name matches (else
+    ''' record 1) together with whether the patient check passed. Throws on a service error, and
+    ''' throws the walk-in message when carePatientCheck rejects the result.
     ''' </summary>
     Public Function FetchPatInfoCert(ByVal dto As PatInfoCertDto) As (Msg2Record, Boolean)
         Dim ymd As String = Now.ToString("yyyyMMdd")
@@ -403,8 +403,8 @@ Public Class clsCareSupply
             End With
         Next i
 
-        ' Msg2Data is always record 1 of the response, whichever record is selected below.
-        ' FetchPatInfoByQrCode, FetchPatInfoCert and SendMessage1 read this record.
+        ' Msg2Data is record 1 of the response until a record is selected below, which then takes
+        ' its place. FetchPatInfoByQrCode, FetchPatInfoCert and SendMessage1 read this record.
         dto.Msg2Data = M1R(1)
 
         ' IsOnlyCheckFromDesk == TRUE, 환자 확인 모드
@@ -442,6 +442,7 @@ Public Class clsCareSupply
         End If
 
         If SelectedIndex > 0 Then
+            dto.Msg2Data = M1R(SelectedIndex)
             With M1R(SelectedIndex)
                 If UCase(.errorCode) = "IWS10001" Then
                     ' With obstYn Y, a register code starting with E is stored with F instead; for
@@ -465,7 +466,7 @@ Public Class clsCareSupply
                     ' cfhcRem here and pregRemAmt further on are inserted unquoted, as numbers.
                     vSql = vSql & " '" & SqlEsc(.qlfType) & "', '" & SqlEsc(.qlfChwidukDt) & "', '" & SqlEsc(.sedaejuNm) & "', '" & SqlEsc(.protAdminSym) & "', '" & SqlEsc(.asylmSym) & "', '" & SqlEsc(.payRestricDt) & "', '" & SqlEsc(.sbrdnType) & "', " & .cfhcRem & ", "
                     vSql = vSql & " '" & SqlEsc(.ykiho1) & "', '" & SqlEsc(.ykiho2) & "', '" & SqlEsc(.ykiho3) & "', '" & SqlEsc(.ykiho4) & "', '" & SqlEsc(.yoyangNm1) & "', '" & SqlEsc(.yoyangNm2) & "', '" & SqlEsc(.yoyangNm3) & "', '" & SqlEsc(.yoyangNm4) & "', '" & SqlEsc(.dprtYn) & "', "
-                    vSql = vSql & " '" & SqlEsc(.obstRegDt) & "', 'N', '" & SqlEsc(clientinfo) & "', '" & SqlEsc(clientJumin) & "', DATE_FORMAT(now(),'%Y%m%d%H%h%i'), '" & SqlEsc(.errorCode) & "', '" & SqlEsc(.errorMessage) & "', '', '', '', '" & SqlEsc(Baby) & "', "
+                    vSql = vSql & " '" & SqlEsc(.obstRegDt) & "', 'N', '" & SqlEsc(clientinfo) & "', '" & SqlEsc(clientJumin) & "', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '" & SqlEsc(.errorCode) & "', '" & SqlEsc(.errorMessage) & "', '', '', '', '" & SqlEsc(Baby) & "', "
                     vSql = vSql & " '" & SqlEsc(motherJumin) & "', '" & SqlEsc(motherName) & "', '" & SqlEsc(.disRegPrson1) & "', '" & SqlEsc(.disRegPrson2) & "', '" & SqlEsc(.disRegPrson3) & "', '" & SqlEsc(.disRegPrson4) & "', '" & SqlEsc(.pregYn) & "', " & .pregRemAmt & ", "
                     vSql = vSql & " '', '', '" & SqlEsc(.disRegPrson5) & "', '" & SqlEsc(.disRegPrson6) & "', '" & SqlEsc(.disRegPrson7) & "', '" & SqlEsc(.sangsilProcDt) & "', '" & SqlEsc(.disRegPrson8) & "', '" & SqlEsc(.qlfRestrictCd) & "', '" & SqlEsc(.disRegPrson9) & "', "
                     vSql = vSql & " '" & SqlEsc(.dentTop) & "', '" & SqlEsc(.dentBottom) & "', '" & SqlEsc(.dentImpl1) & "', '" & SqlEsc(.dentImpl2) & "', '" & SqlEsc(.obstYn) & "', '" & SqlEsc(.diabetesCd) & "', '" & SqlEsc(.disRegPrson10) & "', '" & SqlEsc(.disRegPrson11) & "', "
@@ -745,9 +746,9 @@ etc_Renamed:
     End Function
 
     ''' <summary>
-    ''' Wrapper for callers that pass separate arguments. It runs SendMessage and copies the id and
-    ''' name from Msg2Data (record 1) back unless Baby is 1. Any error text is shown in a message
-    ''' box.
+    ''' Wrapper for callers that pass separate arguments. It runs SendMessage and, when that
+    ''' succeeded, copies the id and name of the selected record (Msg2Data) back unless Baby is 1.
+    ''' Any error text is shown in a message box.
     ''' </summary>
     Public Function SendMessage1(ByVal tCon As MySqlConnection,
                                  ByVal tWsrec As SuRec,
@@ -782,7 +783,7 @@ etc_Renamed:
         dto.QRCode = QRCode
         dto.idCfrExcepYn = idCfrExcepYn
         Dim ret = Me.SendMessage(dto, message)
-        If Baby <> "1" Then
+        If Baby <> "1" And ret Then
             Jumin = dto.Msg2Data.sujinjaJuminNo
             Suname = dto.Msg2Data.sujinjaJuminNm
         End If
@@ -1559,7 +1560,7 @@ etc_Renamed:
                             vSql = vSql & " msg4_gyobuyn = '" & SqlEsc(GyobuYN) & "', "
                             vSql = vSql & " msg4_clientinfo = '" & SqlEsc(clientInfo) & "', "
                             vSql = vSql & " msg4_clientjumin = '" & SqlEsc(clientJumin) & "', "
-                            vSql = vSql & " msg4_senddate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                            vSql = vSql & " msg4_senddate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                             vSql = vSql & " msg4_admtype = '" & SqlEsc(.admType) & "', "
                             vSql = vSql & " msg4_admnumber = '" & SqlEsc(.cfhcCfrNo) & "', "
                             vSql = vSql & " msg4_admbongubun = '" & SqlEsc(bonGubun) & "', "
@@ -1582,7 +1583,7 @@ etc_Renamed:
                             vSql = vSql & " msg4_admdisnumber = '" & SqlEsc(disNumber) & "', "
                             vSql = vSql & " msg4_admspecialcode = '" & SqlEsc(SpecialCode) & "', "
                             vSql = vSql & " msg4_admrequestyn = '" & SqlEsc(requestYn) & "', "
-                            vSql = vSql & " msg4_admdate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                            vSql = vSql & " msg4_admdate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                             vSql = vSql & " msg4_admprogram = '" & SqlEsc(admProgram) & "' "
                             ' msg4_auto alone does not pick the row. Saup, weibgu, chart, yuhyung,
                             ' jinchal and ymd must match too, or nothing is updated.
@@ -1708,7 +1709,7 @@ etc_Renamed:
                         vSql = vSql & " msg4_cantype = '" & SqlEsc(.cnclType) & "', "
                         vSql = vSql & " msg4_candmdrest = " & .cfhcRem & ", "
                         vSql = vSql & " msg4_canpregrest = " & .pregRemAmt & ", "
-                        vSql = vSql & " msg4_candate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                        vSql = vSql & " msg4_candate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                         vSql = vSql & " msg4_canclientinfo = '" & SqlEsc(clientInfo) & "', "
                         vSql = vSql & " msg4_canclientjumin = '" & SqlEsc(clientJumin) & "' "
                         ' Only msg4_auto identifies the row here, unlike the approval update.
@@ -1862,7 +1863,7 @@ etc_Renamed:
                             vSql = vSql & " msg4_gyobuyn = '" & SqlEsc(GyobuYN) & "', "
                             vSql = vSql & " msg4_clientinfo = '" & SqlEsc(clientInfo) & "', "
                             vSql = vSql & " msg4_clientjumin = '" & SqlEsc(clientJumin) & "', "
-                            vSql = vSql & " msg4_senddate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                            vSql = vSql & " msg4_senddate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                             vSql = vSql & " msg4_admtype = '" & SqlEsc(.admType) & "', "
                             vSql = vSql & " msg4_admnumber = '" & SqlEsc(.cfhcCfrNo) & "', "
                             vSql = vSql & " msg4_admilsu = " & Ilsu & ", "
@@ -1879,7 +1880,7 @@ etc_Renamed:
                             vSql = vSql & " msg4_admingubun = '" & SqlEsc(inGubun) & "', "
                             vSql = vSql & " msg4_admgyobuyn = '" & SqlEsc(GyobuYN) & "', "
                             vSql = vSql & " msg4_admdisnumber = '" & SqlEsc(disNumber) & "', "
-                            vSql = vSql & " msg4_admdate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                            vSql = vSql & " msg4_admdate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                             vSql = vSql & " msg4_admprogram = '" & SqlEsc(admProgram) & "' "
                             vSql = vSql & " WHERE msg4_auto = " & msg4Auto & " "
                             vSql = vSql & " AND msg4_saup = '" & SqlEsc(Saup) & "' "
@@ -1980,7 +1981,7 @@ etc_Renamed:
                         vSql = vSql & " msg4_cantype = '" & SqlEsc(.cnclType) & "', "
                         vSql = vSql & " msg4_candmdrest = " & .cfhcRem & ", "
                         vSql = vSql & " msg4_canpregrest = " & .pregRemAmt & ", "
-                        vSql = vSql & " msg4_candate = DATE_FORMAT(now(),'%Y%m%d%H%h%i'), "
+                        vSql = vSql & " msg4_candate = DATE_FORMAT(now(),'%Y%m%d%H%i%s'), "
                         vSql = vSql & " msg4_canclientinfo = '" & SqlEsc(clientInfo) & "', "
                         vSql = vSql & " msg4_canclientjumin = '" & SqlEsc(clientJumin) & "' "
                         vSql = vSql & " WHERE msg4_auto = " & msg4Auto & " "

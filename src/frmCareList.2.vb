@@ -18,16 +18,16 @@ Partial Public Class frmCareList
 
 
     ''' <summary>
-    ''' Only a right-click on a data cell whose column 16 is not blank attaches an approval menu.
-    ''' Row-header clicks and blank rows leave the menu unchanged.
+    ''' Only a right-click on a data cell whose column 16 is not blank makes that cell active and
+    ''' attaches an approval menu. Row-header clicks and blank rows leave the menu unchanged.
     ''' </summary>
     Private Sub sprCareList_CellClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles sprCareList.CellClick
         If e.Button = MouseButtons.Right Then
 
             With sprCareList.ActiveSheet
                 If Not e.RowHeader Then
-                    If Trim(.Cells(.ActiveRowIndex, 16).Text) <> "" Then
-                        .SetActiveCell(.ActiveRowIndex, .ActiveColumnIndex)
+                    If Trim(.Cells(e.Row, 16).Text) <> "" Then
+                        .SetActiveCell(e.Row, e.Column)
 
                         ' Only tabs 0 and 2 set a menu here. On any other tab, the menu attached
                         ' by an earlier click stays in place.

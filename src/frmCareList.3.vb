@@ -126,8 +126,16 @@ Partial Public Class frmCareList
 
             If .ShowDialog = DialogResult.OK Then
                 sFile = SV.FileName
-                ' Only custom column header text is written along with the data.
-                sprCareList.SaveExcel(sFile, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly)
+                ' Only custom column header text is written along with the data, in the format
+                ' that the file's extension names: xlsx, csv, else the binary xls.
+                Select Case LCase(IO.Path.GetExtension(sFile))
+                    Case ".xlsx"
+                        sprCareList.SaveExcel(sFile, FarPoint.Excel.ExcelSaveFlags.UseOOXMLFormat Or FarPoint.Excel.ExcelSaveFlags.SaveCustomColumnHeaders)
+                    Case ".csv"
+                        sprCareList.ActiveSheet.SaveTextFile(sFile, FarPoint.Win.Spread.TextFileFlags.None, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly, vbCrLf, ",", Chr(34))
+                    Case Else
+                        sprCareList.SaveExcel(sFile, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly)
+                End Select
                 SnExcel = True
             Else
                 SnExcel = False
@@ -136,9 +144,18 @@ Partial Public Class frmCareList
 
     End Function
 
+    ''' <summary>
+    ''' The printer and paper chosen here are kept in both sheets' print settings, which the
+    ''' printing in btnPrint_Click uses.
+    ''' </summary>
     Private Sub btnPrintSet_Click(sender As Object, e As EventArgs) Handles btnPrintSet.Click
         Dim pS As New PrintDialog
-        pS.ShowDialog()
+        If pS.ShowDialog() = DialogResult.OK Then
+            For Each sv As FarPoint.Win.Spread.SheetView In sprCareList.Sheets
+                sv.PrintInfo.Printer = pS.PrinterSettings.PrinterName
+                sv.PrintInfo.PaperSize = pS.PrinterSettings.DefaultPageSettings.PaperSize
+            Next
+        End If
     End Sub
 
     Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
@@ -292,7 +309,7 @@ Partial Public Class frmCareList
 
         With sprCareList.Sheets(0)
             DtCntF = RecMsg4.Rows.Count
-            .RowCount = RecMsg4.Rows.Count * 4
+            .RowCount = RecMsg4.Rows.Count * 4 + 1
             For Each R As DataRow In RecMsg4.Rows
                 ' Lets the form repaint so the progress bar moves while rows are added.
                 Application.DoEvents()
@@ -440,11 +457,14 @@ Partial Public Class frmCareList
 
             If chkHapInx = 1 Then
 
-                ' After the loop, this closes out the last day and month and adds the grand total.
+                ' After the loop, this closes out the last day, month and year and adds the grand
+                ' total.
                 HapDisplay(sprCareList, DtCnt, 0, "♠ 일합계", 1, iCnt, 11, iHap, 12, iHap1, 13, iHap2, 14, iHap3, 15, iHap4, Color.FromArgb(255, 255, 192))
                 DtCnt = DtCnt + 1
                 HapDisplay(sprCareList, DtCnt, 0, "◈ 월합계", 1, mCnt, 11, mHap, 12, mHap1, 13, mHap2, 14, mHap3, 15, mHap4, Color.FromArgb(207, 253, 206))
 
+                DtCnt = DtCnt + 1
+                HapDisplay(sprCareList, DtCnt, 0, "⊙ 년합계", 1, yCnt, 11, yHap, 12, yHap1, 13, yHap2, 14, yHap3, 15, yHap4, Color.White)
                 DtCnt = DtCnt + 1
                 HapDisplay(sprCareList, DtCnt, 0, "♣ 총합계", 1, tCnt, 11, tHap, 12, tHap1, 13, tHap2, 14, tHap3, 15, tHap4, Color.FromArgb(255, 192, 128))
             End If

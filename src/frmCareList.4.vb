@@ -98,10 +98,10 @@ Partial Public Class frmCareList
 
         With sprCareList.Sheets(1)
             totCount = ds.Rows.Count
-            ' Each record can be followed by at most three break subtotals, and three closing
-            ' totals are added, so n records need at most n + 3(n-1) + 3 = 4n rows. For example,
-            ' 10 records need at most 40 rows.
-            .RowCount = ds.Rows.Count * 4
+            ' Each record can be followed by at most three break subtotals, and four closing
+            ' totals are added, so n records need at most n + 3(n-1) + 4 = 4n + 1 rows. For
+            ' example, 10 records need at most 41 rows.
+            .RowCount = ds.Rows.Count * 4 + 1
         End With
 
         For Each oRow As DataRow In ds.Rows
@@ -269,10 +269,12 @@ Partial Public Class frmCareList
 
         '합계띄우기
         If sChkH = 1 Then
-            ' At the end, the day, month and grand totals are written, but no year total.
+            ' At the end, the day, month, year and grand totals are written.
             HapDisplay(sprCareList, lRow, 0, "♠ 일합계", 1, iQty_h1, 14, iAmt_s1, 15, iAmt_f1, -1, 0, 16, iAmt_tot1, 17, iAmt_per1, Color.FromArgb(255, 255, 192))
             lRow = lRow + 1
             HapDisplay(sprCareList, lRow, 0, "◈ 월합계", 1, iQty_h2, 14, iAmt_s2, 15, iAmt_f2, -1, 0, 16, iAmt_tot2, 17, iAmt_per2, Color.FromArgb(207, 253, 206))
+            lRow = lRow + 1
+            HapDisplay(sprCareList, lRow, 0, "⊙ 년합계", 1, iQty_h3, 14, iAmt_s3, 15, iAmt_f3, -1, 0, 16, iAmt_tot3, 17, iAmt_per3, Color.White)
             lRow = lRow + 1
             HapDisplay(sprCareList, lRow, 0, "♣ 총합계", 1, iQty_h4, 14, iAmt_s4, 15, iAmt_f4, -1, 0, 16, iAmt_tot4, 17, iAmt_per4, Color.FromArgb(255, 192, 128))
         End If

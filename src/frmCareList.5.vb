@@ -127,11 +127,11 @@ Partial Public Class frmCareList
         careR.Etc4 = Trim(dRow(0).Item("msg4_etc4") & "")
         careR.Baby = Trim(dRow(0).Item("msg4_baby") & "")
         careR.motherJumin = Trim(dRow(0).Item("msg4_motherjumin") & "")
-        careR.Etc6 = Trim(dRow(0).Item("msg4_etc1") & "")
-        careR.Etc7 = Trim(dRow(0).Item("msg4_etc2") & "")
-        careR.Etc8 = Trim(dRow(0).Item("msg4_etc3") & "")
-        careR.Etc9 = Trim(dRow(0).Item("msg4_etc4") & "")
-        careR.Etc10 = Trim(dRow(0).Item("msg4_etc5") & "")
+        careR.Etc6 = Trim(dRow(0).Item("msg4_etc6") & "")
+        careR.Etc7 = Trim(dRow(0).Item("msg4_etc7") & "")
+        careR.Etc8 = Trim(dRow(0).Item("msg4_etc8") & "")
+        careR.Etc9 = Trim(dRow(0).Item("msg4_etc9") & "")
+        careR.Etc10 = Trim(dRow(0).Item("msg4_etc10") & "")
         dt = Nothing
         Return True
     End Function

@@ -17,7 +17,7 @@ Public Class frmCareSelect
     End Sub
 
     Private Sub sprCare_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles sprCare.CellDoubleClick
-        If e.RowHeader = True Then
+        If e.ColumnHeader = False Then
             With sprCare.ActiveSheet
                 If IsNumeric(.Cells(e.Row, 7).Text) = True Then
                     sInx = CInt(.Cells(e.Row, 7).Text)

@@ -88,8 +88,14 @@ Module modNhicInterface
     End Sub
 
     ''' <summary>
-    ''' This runs a full cycle on each call: library init, socket start, encrypted send, callback
-    ''' registration, socket stop, and library shutdown.
+    ''' The delegate handed to SetCallback, kept so that it is not collected while the native
+    ''' library holds its pointer.
+    ''' </summary>
+    Private nhicCallback As CallbackDelegate
+
+    ''' <summary>
+    ''' This runs a full cycle on each call: library init, callback registration, socket start,
+    ''' encrypted send, socket stop, and library shutdown.
     ''' </summary>
     Public Function nhicInterface(ByVal sendMessage As String) As Boolean
         Dim rtn = Initialize()
@@ -107,6 +113,11 @@ Module modNhicInterface
         Dim startResult As Boolean
         Dim message As String = ""
 
+        ' The callback is registered before the socket starts, so a reply that arrives while the
+        ' socket is open reaches getCallback.
+        nhicCallback = New CallbackDelegate(AddressOf getCallback)
+        SetCallback(nhicCallback)
+
         ' The native Integer result is converted to Boolean, so any nonzero value becomes True.
         startResult = SocketStart(ip, port, connTimeoutMsec, recvTimeoutMsec, sendTimeoutMsec, autoReconnectSec, message)
 
@@ -116,12 +127,11 @@ Module modNhicInterface
         ' The Boolean result is converted to Integer, so True becomes -1 and False becomes 0.
         sendStatus = sendHData(encMessage)
 
-        SetCallback(New CallbackDelegate(AddressOf getCallback))
         SocketStop()
         unInitialize()
 
-        ' The result says whether the message went out.
-        nhicInterface = (sendStatus <> 0)
+        ' The result says whether the socket started and the message went out.
+        nhicInterface = startResult And (sendStatus <> 0)
     End Function
 
     ''' <summary>

@@ -43,9 +43,9 @@ Public Class CareListTests
 
         Search("20261101", "20261231", totals:=True)
         rows = SheetRows(frm.sprCareList.ActiveSheet, 11)
-        Assert.Equal({"2026-11-30", "♠ 일합계", "◈ 월합계", "2026-12-01", "", "♠ 일합계", "◈ 월합계", "♣ 총합계"}, rows.Select(Function(r) r.Split("|"c)(0)))
+        Assert.Equal({"2026-11-30", "♠ 일합계", "◈ 월합계", "2026-12-01", "", "♠ 일합계", "◈ 월합계", "⊙ 년합계", "♣ 총합계"}, rows.Select(Function(r) r.Split("|"c)(0)))
         Assert.EndsWith("|5,000", rows(6))
-        Assert.Equal("3 건", rows(7).Split("|"c)(1))
+        Assert.Equal({"3 건", "3 건"}, {rows(7).Split("|"c)(1), rows(8).Split("|"c)(1)})
 
         ' The failure tab lists the claim sent at failure time, read from its own columns.
         frm.stiAuth2.RaiseClick()
@@ -63,7 +63,7 @@ Public Class CareListTests
         Search("20261101", "20261231", inpatient:=True, totals:=True)
         Assert.Same(frm.sprCareList_Sheet2, frm.sprCareList.ActiveSheet)
         Dim firsts = SheetRows(frm.sprCareList.ActiveSheet, 1).Select(Function(r) r.Split("|"c)(0)).Where(Function(c) c <> "").ToList()
-        Assert.Equal({"00000001", "00000002", "♠ 일합계", "◈ 월합계", "00000003", "♠ 일합계", "◈ 월합계", "♣ 총합계"}, firsts)
+        Assert.Equal({"00000001", "00000002", "♠ 일합계", "◈ 월합계", "00000003", "♠ 일합계", "◈ 월합계", "⊙ 년합계", "♣ 총합계"}, firsts)
     End Sub
 
     <Fact>
@@ -138,40 +138,51 @@ Public Class CareListTests
     End Sub
 
     <Fact>
-    Public Sub SavingAsExcelWritesTheListWithItsHeaders()
+    Public Sub SavingAsExcelWritesTheListWithItsHeadersInTheChosenFilesFormat()
         AddClaim("00000001", Today8, "1", 1000)
         frm = OpenList()
         frm.btnStart.PerformClick()
         frm.cmbPrint.SelectedIndex = 1
-        Dim file As String = Path.Combine(WorkDir, "list.xls")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Dim texts = WithDialogs(Sub() frm.btnPrint.PerformClick(),
-            Function(f)
-                Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                Dim owner = f.GetType().GetField("owner", flags)
-                If owner Is Nothing OrElse Not TypeOf owner.GetValue(f) Is SaveFileDialog Then Return True
-                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner.GetValue(f)), ComboBox).Text = file
-                CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner.GetValue(f)), Button).PerformClick()
-                Return False
-            End Function)
-        Assert.Contains("성공적으로 저장되었습니다", texts.Last())
-        Using s = IO.File.OpenRead(file)
-            Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
-            Assert.Equal("진료일자", sheet.GetRow(0).GetCell(0).StringCellValue)
-            Assert.Equal("김민수", sheet.GetRow(1).GetCell(2).StringCellValue)
-        End Using
+        For Each ext In {"xls", "xlsx", "csv"}
+            Dim file As String = Path.Combine(WorkDir, "list." & ext)
+            If IO.File.Exists(file) Then IO.File.Delete(file)
+            Dim texts = WithDialogs(Sub() frm.btnPrint.PerformClick(),
+                Function(f)
+                    Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                    Dim owner = f.GetType().GetField("owner", flags)
+                    If owner Is Nothing OrElse Not TypeOf owner.GetValue(f) Is SaveFileDialog Then Return True
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner.GetValue(f)), ComboBox).Text = file
+                    CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner.GetValue(f)), Button).PerformClick()
+                    Return False
+                End Function)
+            Assert.Contains("성공적으로 저장되었습니다", texts.Last())
+            If ext = "csv" Then
+                Assert.StartsWith("진료일자,차트번호,수진자명", IO.File.ReadAllLines(file)(0))
+                Assert.Contains(",김민수,", IO.File.ReadAllLines(file)(1))
+                Continue For
+            End If
+            Using s = IO.File.OpenRead(file)
+                Dim sheet = If(ext = "xls", CType(New NPOI.HSSF.UserModel.HSSFWorkbook(s), NPOI.SS.UserModel.IWorkbook), New NPOI.XSSF.UserModel.XSSFWorkbook(s)).GetSheetAt(0)
+                Assert.Equal("진료일자", sheet.GetRow(0).GetCell(0).StringCellValue)
+                Assert.Equal("김민수", sheet.GetRow(1).GetCell(2).StringCellValue)
+            End Using
+        Next
     End Sub
 
     <Fact>
-    Public Sub PrinterSetupOpensThePrintDialog()
+    Public Sub PrinterSetupKeepsTheChosenPrinterForPrinting()
         frm = OpenList()
-        Dim dialogs As New List(Of Object)
+        Dim chosen As String = Nothing
         WithDialogs(Sub() frm.btnPrintSet.PerformClick(),
                     Function(f)
-                        dialogs.Add(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f))
-                        Return True
+                        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                        Dim dialog = CType(f.GetType().GetField("owner", flags).GetValue(f), PrintDialog)
+                        chosen = CType(GetType(PrintDialog).GetField("printer_combo", flags).GetValue(dialog), ComboBox).Text
+                        CType(GetType(PrintDialog).GetField("accept_button", flags).GetValue(dialog), Button).PerformClick()
+                        Return False
                     End Function)
-        Assert.IsType(Of PrintDialog)(dialogs.First())
+        Assert.NotEmpty(chosen)
+        Assert.Equal({chosen, chosen}, {frm.sprCareList.Sheets(0).PrintInfo.Printer, frm.sprCareList.Sheets(1).PrintInfo.Printer})
     End Sub
     Private Shared Sub Approvals(ParamArray numbers() As String)
         IO.File.WriteAllLines(Registry & ".adm", numbers.Select(Function(n) String.Join(vbTab, {"cfhcCfrNo=" & n, "state=approved",

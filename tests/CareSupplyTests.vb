@@ -35,19 +35,26 @@ Public Class CareSupplyTests
     End Sub
 
     <Fact>
-    Public Sub EligibilityAsksWhichRecordWhenNoNameMatches()
+    Public Sub EligibilityAsksWhichRecordWhenNoNameMatchesAndGivesTheChosenOneBack()
         ResetDatabase(Line("8001011234567", "김민지"), Line("8001011234567", "김민정"))
-        Dim message As String = ""
+        Dim jumin As String = "8001011234567", name As String = "김민수"
         Dim shown As New List(Of String)
-        WithDialogs(Sub() care.SendMessage(Dto("8001011234567", "김민수"), message),
+        WithDialogs(Sub() care.SendMessage1(myCon, WSREC, WKSREC, Ymd, "01", "D01", "12345678", jumin, name),
                     Function(f)
-                        Dim spr = CType(f.Controls("sprCare"), FarPoint.Win.Spread.FpSpread)
+                        Dim spr = TryCast(f.Controls("sprCare"), FarPoint.Win.Spread.FpSpread)
+                        If spr Is Nothing Then Return True
                         shown.AddRange(SheetRows(spr.ActiveSheet, 1))
-                        spr.PerformCellDoubleClick(1, 0, rowHeader:=True)
-                        Return False
+                        spr.PerformCellDoubleClick(1, 0)
+                        Return Not f.IsDisposed
                     End Function)
         Assert.Equal({"800101-1234567|김민지", "800101-1234567|김민정"}, shown)
         Assert.Equal("김민정", Scalar("SELECT msg2_suname FROM nmessage2"))
+        Assert.Equal("김민정", name)
+
+        ' A failed call leaves the caller's id and name as they were.
+        WSREC.Setup158 = Registry & ".missing"
+        WithDialogs(Sub() care.SendMessage1(myCon, WSREC, WKSREC, Ymd, "01", "D01", "12345678", jumin, name))
+        Assert.Equal("8001011234567|김민정", jumin & "|" & name)
     End Sub
 
     <Fact>

@@ -29,6 +29,8 @@ Namespace FarPoint.Win.Spread
             Using doc As New PrintDocument
                 doc.DocumentName = sv.SheetName
                 doc.PrintController = New StandardPrintController
+                If info.Printer <> "" Then doc.PrinterSettings.PrinterName = info.Printer
+                If info.PaperSize IsNot Nothing Then doc.DefaultPageSettings.PaperSize = info.PaperSize
                 doc.DefaultPageSettings.Landscape = info.Orientation = PrintOrientation.Landscape
                 doc.DefaultPageSettings.Margins = New Margins(info.Margin.Left, info.Margin.Right, info.Margin.Top, info.Margin.Bottom)
                 AddHandler doc.PrintPage,
@@ -191,18 +193,22 @@ Namespace FarPoint.Win.Spread
         End Function
 
         ''' <summary>
-        ''' Saves the active sheet as a workbook, .xlsx as XSSF and any other name as HSSF (.xls):
-        ''' unless includeHeaders is None a first row of every column's header text, then the rows up
-        ''' to the last one holding text, as text cells. Returns True.
+        ''' Saves the active sheet as an .xls workbook (HSSF), whatever the file's name: unless
+        ''' includeHeaders is None a first row of every column's header text, then the rows up to the
+        ''' last one holding text, as text cells. Returns True.
         ''' </summary>
         Public Function SaveExcel(fileName As String, includeHeaders As IncludeHeaders) As Boolean
+            Return SaveBook(New HSSFWorkbook(), fileName, includeHeaders)
+        End Function
+
+        ''' <summary>As SaveExcel above; UseOOXMLFormat writes .xlsx (XSSF), SaveCustomColumnHeaders the header row.</summary>
+        Public Function SaveExcel(fileName As String, saveFlags As FarPoint.Excel.ExcelSaveFlags) As Boolean
+            Return SaveBook(If(saveFlags.HasFlag(FarPoint.Excel.ExcelSaveFlags.UseOOXMLFormat), CType(New XSSFWorkbook(), IWorkbook), New HSSFWorkbook()), fileName,
+                            If(saveFlags.HasFlag(FarPoint.Excel.ExcelSaveFlags.SaveCustomColumnHeaders), IncludeHeaders.ColumnHeadersCustomOnly, IncludeHeaders.None))
+        End Function
+
+        Private Function SaveBook(book As IWorkbook, fileName As String, includeHeaders As IncludeHeaders) As Boolean
             Dim sheet = ActiveSheet
-            Dim book As IWorkbook
-            If Path.GetExtension(fileName).Equals(".xlsx", StringComparison.OrdinalIgnoreCase) Then
-                book = New XSSFWorkbook()
-            Else
-                book = New HSSFWorkbook()
-            End If
             Dim ws = book.CreateSheet(WorkbookUtil.CreateSafeSheetName(If(String.IsNullOrEmpty(sheet.SheetName), "Sheet1", sheet.SheetName)))
             Dim first = If(includeHeaders = IncludeHeaders.None, 0, 1)
             Dim headerRow = If(first = 1, ws.CreateRow(0), Nothing)

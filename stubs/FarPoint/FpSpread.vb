@@ -87,12 +87,13 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Does what a mouse click does: makes (row, column) the active sheet's active cell (a -1
-        ''' leaves that index as it is, as a header click does) and raises CellClick.
+        ''' Does what a mouse click does: a left click makes (row, column) the active sheet's active
+        ''' cell (a -1 leaves that index as it is, as a header click does), a right click leaves the
+        ''' active cell where it was; then it raises CellClick.
         ''' </summary>
         Public Sub PerformCellClick(row As Integer, column As Integer, Optional button As MouseButtons = MouseButtons.Left,
                                     Optional rowHeader As Boolean = False, Optional columnHeader As Boolean = False)
-            Activate(row, column)
+            If button <> MouseButtons.Right Then Activate(row, column)
             RaiseEvent CellClick(Me, New CellClickEventArgs(button, row, column, rowHeader, columnHeader))
         End Sub
 

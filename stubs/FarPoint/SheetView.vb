@@ -252,6 +252,24 @@ Namespace FarPoint.Win.Spread
             Return -1
         End Function
 
+        ''' <summary>
+        ''' Saves the sheet as delimited text (UTF-8): unless includeHeaders is None a first line of
+        ''' header texts, then the rows up to the last one holding text. A cell holding a delimiter is
+        ''' put between cell delimiters, each one inside it doubled. Returns True.
+        ''' </summary>
+        Public Function SaveTextFile(fileName As String, textFileFlags As TextFileFlags, includeHeaders As IncludeHeaders,
+                                     rowDelimiter As String, columnDelimiter As String, cellDelimiter As String) As Boolean
+            Dim quote = Function(t As String) If(cellDelimiter <> "" AndAlso (t.Contains(columnDelimiter) OrElse t.Contains(rowDelimiter) OrElse t.Contains(cellDelimiter)),
+                                                 cellDelimiter & t.Replace(cellDelimiter, cellDelimiter & cellDelimiter) & cellDelimiter, t)
+            Dim lines As New List(Of String)
+            If includeHeaders <> IncludeHeaders.None Then lines.Add(String.Join(columnDelimiter, Enumerable.Range(0, _columnCount).Select(Function(c) quote(HeaderText(c)))))
+            For r = 0 To GetLastNonEmptyRow(NonEmptyItemFlag.Data)
+                lines.Add(String.Join(columnDelimiter, Enumerable.Range(0, _columnCount).Select(Function(c) quote(Cells(r, c).Text))))
+            Next
+            IO.File.WriteAllText(fileName, String.Join(rowDelimiter, lines) & rowDelimiter, System.Text.Encoding.UTF8)
+            Return True
+        End Function
+
         ''' <summary>A column's header text: ColumnHeader cell (0, column), else the column's Label.</summary>
         Friend Function HeaderText(column As Integer) As String
             Dim text = ColumnHeader.Cells(0, column).Text

@@ -31,6 +31,16 @@ Namespace FarPoint.Win.Spread.Model
     End Enum
 End Namespace
 
+Namespace FarPoint.Excel
+    ''' <summary>SaveExcel's options: a first row of column header texts, and .xlsx instead of .xls.</summary>
+    <Flags>
+    Public Enum ExcelSaveFlags
+        NoFlagsSet = 0
+        SaveCustomColumnHeaders = 4
+        UseOOXMLFormat = 32768
+    End Enum
+End Namespace
+
 Namespace FarPoint.Win.Spread.CellType
     ''' <summary>Plain text cells (every cell here is shown as text).</summary>
     Public Class TextCellType
@@ -54,6 +64,11 @@ Namespace FarPoint.Win.Spread
     Public Enum GridLines
         None
         Both
+    End Enum
+
+    ''' <summary>SaveTextFile's options; None is the plain delimited text.</summary>
+    Public Enum TextFileFlags
+        None
     End Enum
 
     ''' <summary>In RowMode the whole active row is highlighted.</summary>
@@ -180,9 +195,12 @@ Namespace FarPoint.Win.Spread
     ''' left, centre or right, /n starts a line, /p and /pc give the page number and count, // is a
     ''' slash, /fn"name" /fz"size" /fb1 /fu1 set the font; other /f codes are dropped. HeaderHeight is
     ''' a minimum, in hundredths of an inch. UseMax prints rows up to the last one holding text.
-    ''' Footer, ShowBorder and the smart-print rules are only kept: columns always scale to the page.
+    ''' Printer (a name) and PaperSize, when set, replace the default printer's. Footer, ShowBorder
+    ''' and the smart-print rules are only kept: columns always scale to the page.
     ''' </summary>
     Public Class PrintInfo
+        Public Property Printer As String = ""
+        Public Property PaperSize As Drawing.Printing.PaperSize
         Public Property Header As String = ""
         Public Property Footer As String = ""
         Public Property HeaderHeight As Integer
