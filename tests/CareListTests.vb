@@ -157,8 +157,9 @@ Public Class CareListTests
                 End Function)
             Assert.Contains("성공적으로 저장되었습니다", texts.Last())
             If ext = "csv" Then
-                Assert.StartsWith("진료일자,차트번호,수진자명", IO.File.ReadAllLines(file)(0))
-                Assert.Contains(",김민수,", IO.File.ReadAllLines(file)(1))
+                Dim lines = IO.File.ReadAllLines(file)
+                Assert.StartsWith("진료일자,차트번호,수진자명", lines(0))
+                Assert.Contains(",김민수,", lines(1))
                 Continue For
             End If
             Using s = IO.File.OpenRead(file)
