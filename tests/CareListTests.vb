@@ -2,7 +2,7 @@ Imports System.IO
 Imports callaTo
 
 ''' <summary>
-''' The approval list window (J1–J7), opened through Message4List as a host does.
+''' The approval list window, opened through Message4List as a host does.
 ''' </summary>
 Public Class CareListTests
     Implements IDisposable

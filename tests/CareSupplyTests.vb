@@ -3,8 +3,8 @@ Imports System.Text
 Imports callaTo
 
 ''' <summary>
-''' The web-service jobs of clsCareSupply (J8–J15) against MariaDB and the WebService stand-in, the
-''' claim numbers (J16), the Windows check (J17) and the relay message (J18).
+''' The web-service jobs of clsCareSupply against MariaDB and the WebService stand-in, the claim
+''' numbers, the Windows check and the relay message.
 ''' </summary>
 Public Class CareSupplyTests
     Private Const Ymd As String = "20261215"
