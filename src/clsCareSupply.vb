@@ -28,8 +28,8 @@ Public Class clsCareSupply
     ''' 1 as failure.
     ''' </summary>
     Private Function CertificationLogin(ByVal url As String, Optional ByVal kind As Integer = 0) As Integer
-        Using capital = New pelnodexModCommon.CertificationLoginManager()
-            Call capital.TryLogin()
+        Using loginManager = New pelnodexModCommon.CertificationLoginManager()
+            Call loginManager.TryLogin()
             Select Case kind
                 Case 1
                     CertificationLogin = WS_Approval(url)
@@ -125,7 +125,7 @@ Public Class clsCareSupply
         Dim patCheck = GetPatCheck(dto, ymd)
         ' Records the result of the patient check taken before the web call; the caller gets it
         ' back unchanged.
-        Dim x = (patCheck = "1")
+        Dim patChecked = (patCheck = "1")
 
         Dim message As String = Nothing
         Dim dto1 As New SendMessageDto
@@ -138,18 +138,18 @@ Public Class clsCareSupply
         dto1.PatCheck = patCheck
         dto1.IsDeskCalled = True
         Me.SendMessage(dto1, message)
-        Dim y = dto1.Msg2Data
+        Dim msg2 = dto1.Msg2Data
         ' The care-patient check below runs only after a successful call.
         If String.IsNullOrEmpty(message) = False Then
             Throw New Exception(message)
         End If
 
         ' 노인 케어로는 처리할 수 없는 환자에 대한 조치 요청
-        If clsCalcModule.carePatientCheck(y.Yuhyung, y.sbrdnType, y.dprtYn, y.qlfRestrictCd, y.mdcareHsptHsptzYn) Then
+        If clsCalcModule.carePatientCheck(msg2.Yuhyung, msg2.sbrdnType, msg2.dprtYn, msg2.qlfRestrictCd, msg2.mdcareHsptHsptzYn) Then
             Throw New Exception("클릭데스크에서 접수할 수 없습니다." & vbCrLf & "접수 창구로 와주시면 도와드리겠습니다. 감사합니다.")
         End If
 
-        Return (dto1.Msg2Data, x)
+        Return (dto1.Msg2Data, patChecked)
     End Function
 
     ''' <summary>
@@ -253,7 +253,7 @@ Public Class clsCareSupply
             errDsc = GetWsValue(0, "message")
             message = $"에러코드:{errCod} 에러내용:{errDsc}{vbCrLf}대상환자:{Suname}{vbCrLf}공단문의전화:1577-1000"
             SendMessage = False
-            GoTo etc_Renamed
+            GoTo closeSession
         End If
 
         ' Records are 1-based: M1R(i) holds response record i, and element 0 is never filled.
@@ -514,12 +514,12 @@ Public Class clsCareSupply
         Else
             message = "선택된 환자가 없습니다.!!"
             SendMessage = False
-            GoTo etc_Renamed
+            GoTo closeSession
         End If
 
 ' Every failure path jumps here so WS_Close always runs. With SelectedIndex 0 the function then
 ' ends without the fill-in.
-etc_Renamed:
+closeSession:
 
         ' The session is closed before the fill-in because each getDisRegPrson call builds and
         ' sends its own request.
