@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Text
 Imports MySql.Data.MySqlClient
 Imports pelnodexVarSetup.clsVarSetup
 Imports pelnodexModCommon
@@ -92,10 +91,9 @@ Public Class clsCareSupply
     ''' 1 of the response.
     ''' </summary>
     Public Function FetchPatInfoByQrCode(ByVal qrCode As String) As Msg2Record
-        Dim dto As SendMessageDto = Nothing
+        Dim dto As New SendMessageDto
         Dim message As String = ""
 
-        dto = New SendMessageDto
         dto.Ymd = Now.ToString("yyyyMMdd")
         dto.Saup = "01"
         dto.YoyangKiho = WKSREC(1).Yoyangno
@@ -201,19 +199,15 @@ Public Class clsCareSupply
         WS_AddParam("msgType", "M1")
         WS_AddParam("ykiho", YoyangKiho)
 
-        Dim byteSujinjaJuminNM() As Byte
-
         ' A QR code takes priority over the baby and ordinary lookups and is sent in upper case.
         If Trim(QRCode) <> "" Then
             WS_AddParam("sujinjaJuminNo", UCase(QRCode))
         ElseIf Trim(Baby) = "1" Then
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(motherName)
             WS_AddParam("sujinjaJuminNo", motherJumin)
-            WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", motherName)
         Else
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
             WS_AddParam("sujinjaJuminNo", Jumin)
-            WS_AddParam("sujinjaJuminNm", Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", Suname)
         End If
         WS_AddParam("diagDt", Ymd)
         ' idYN is Y only when the patient check passed.
@@ -767,9 +761,8 @@ closeSession:
                                  Optional ByVal QRCode As String = "",
                                  Optional ByRef idCfrExcepYn As String = "N") As Boolean
 
-        Dim dto As SendMessageDto = Nothing
+        Dim dto As New SendMessageDto
         Dim message As String = Nothing
-        dto = New SendMessageDto
         dto.Ymd = Ymd
         dto.Saup = Saup
         dto.Jinchal = Jinchal
@@ -1185,20 +1178,16 @@ closeSession:
         WS_AddParam("msgType", "M1")
         WS_AddParam("ykiho", YoyangKiho)
 
-        Dim byteSujinjaJuminNM() As Byte
         Dim wsSuname As String
 
         ' For a baby the query uses the mother's id and name, but the rows below are saved under
         ' Jumin.
         If Trim(Baby) = "1" Then
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(motherName)
             WS_AddParam("sujinjaJuminNo", motherJumin)
-            WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", motherName)
         Else
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
             WS_AddParam("sujinjaJuminNo", Jumin)
-            wsSuname = System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM)
-            WS_AddParam("sujinjaJuminNm", wsSuname)
+            WS_AddParam("sujinjaJuminNm", Suname)
         End If
 
         WS_AddParam("diagDt", Ymd)
@@ -1348,16 +1337,12 @@ closeSession:
         WS_AddParam("msgType", "M1")
         WS_AddParam("ykiho", YoyangKiho)
 
-        Dim byteSujinjaJuminNM() As Byte
-
         If Trim(Baby) = "1" Then
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(motherName)
             WS_AddParam("sujinjaJuminNo", motherJumin)
-            WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", motherName)
         Else
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
             WS_AddParam("sujinjaJuminNo", Jumin)
-            WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", Suname)
         End If
         WS_AddParam("clientInfo", clientInfo)
         WS_AddParam("operatorJuminNo", "")
@@ -1471,19 +1456,10 @@ closeSession:
 
         WS_AddParam("sujinjaJuminNo", Jumin)
 
-        Dim byteSujinjaJuminNM() As Byte
-        Dim suNameText As String
-
         If Trim(Baby) = "1" Then
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(motherJumin)
-            suNameText = System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM)
-
-            WS_AddParam("sujinjaJuminNm", suNameText)
+            WS_AddParam("sujinjaJuminNm", motherJumin)
         Else
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
-            suNameText = System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM)
-
-            WS_AddParam("sujinjaJuminNm", suNameText)
+            WS_AddParam("sujinjaJuminNm", Suname)
         End If
 
         WS_AddParam("ykiho", YoyangKiho)
@@ -1659,18 +1635,10 @@ closeSession:
         WS_AddParam("ykiho", YoyangKiho)
         WS_AddParam("sujinjaJuminNo", Jumin)
 
-        Dim byteSujinjaJuminNM() As Byte
-        Dim suNameText As String
-
         If Trim(Baby) = "1" Then
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(motherJumin)
-
-            WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+            WS_AddParam("sujinjaJuminNm", motherJumin)
         Else
-            byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
-            suNameText = System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM)
-
-            WS_AddParam("sujinjaJuminNm", suNameText)
+            WS_AddParam("sujinjaJuminNm", Suname)
         End If
 
         WS_AddParam("cfhcCfrNo", admNumber)
@@ -1792,14 +1760,12 @@ closeSession:
         Dim i As Integer
         Dim M4 As Msg4Record
         Dim vSql As String
-        Dim byteSujinjaJuminNM() As Byte
 
         WS_AddParam("msgType", "M3")
 
         WS_AddParam("sujinjaJuminNo", Jumin)
 
-        byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
-        WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+        WS_AddParam("sujinjaJuminNm", Suname)
         WS_AddParam("ykiho", YoyangKiho)
         WS_AddParam("diagType", Weibgu)
         WS_AddParam("payDdCnt", CStr(Ilsu))
@@ -1937,15 +1903,13 @@ closeSession:
         Dim i As Integer
         Dim M6 As Msg6Record
         Dim vSql As String
-        Dim byteSujinjaJuminNM() As Byte
 
         WS_AddParam("msgType", "M5")
 
         WS_AddParam("ykiho", YoyangKiho)
         WS_AddParam("sujinjaJuminNo", Jumin)
 
-        byteSujinjaJuminNM = Encoding.UTF8.GetBytes(Suname)
-        WS_AddParam("sujinjaJuminNm", System.Text.Encoding.UTF8.GetString(byteSujinjaJuminNM))
+        WS_AddParam("sujinjaJuminNm", Suname)
 
         WS_AddParam("cfhcCfrNo", admNumber)
         WS_AddParam("diagDt", Ymd)
