@@ -98,7 +98,7 @@ Module modNhicInterface
     ''' encrypted send, socket stop, and library shutdown.
     ''' </summary>
     Public Function nhicInterface(ByVal sendMessage As String) As Boolean
-        Dim rtn = Initialize()
+        Initialize()
         Dim encMessage As String ' 암호화 된 메시지
 
         Dim ip As String = ""
@@ -180,8 +180,6 @@ Module modNhicInterface
         ' Slot 0 is kept empty. Each case grows the array so that its upper bound equals the
         ' parameter count, and entries start at index 1.
         ReDim Preserve mpR(0)
-
-        Dim sendMessage As String ' 완성 함수 반환메시지
 
         ' The service code is matched case-insensitively, but the value sent under "service_code"
         ' keeps the caller's casing.
@@ -531,9 +529,7 @@ Module modNhicInterface
                 Exit Function
         End Select
 
-        sendMessage = paramMessageMaking(mpR)
-
-        nhicMessageMaking = sendMessage ' 함수 반환값
+        nhicMessageMaking = paramMessageMaking(mpR) ' 함수 반환값
 
     End Function
 
