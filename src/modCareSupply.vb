@@ -1,7 +1,5 @@
 Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
-Imports DbDataReader = MySql.Data.MySqlClient.MySqlDataReader
-Imports DbConnection = MySql.Data.MySqlClient.MySqlConnection
 
 
 Imports pelnodexModCommon.modCommon
@@ -158,7 +156,7 @@ Public Module modCareSupply
     ''' counter. The counter comes from the highest number already stored in nmessage4 for that
     ''' msg4_ymd.
     ''' </summary>
-    Public Function disNumberSeek(tCon As DbConnection, Saup As String, Ymd As String, YoyangKiho As String) As String
+    Public Function disNumberSeek(tCon As MySqlConnection, Saup As String, Ymd As String, YoyangKiho As String) As String
         Dim SQL, rtn As String
         Dim dRec As DataTable
 
@@ -178,7 +176,7 @@ Public Module modCareSupply
             With dRec.Select()
                 ' With no stored numbers, IFNULL yields 0. That passes this test and formats to
                 ' "000001", giving the same first number as this branch.
-                If IsDBNull(.GetValue(0)("maxdisnumber")) Or Trim(CStr(.GetValue(0)("maxdisnumber") & "")) = "" Then
+                If IsDBNull(.GetValue(0)("maxdisnumber")) Or Trim(.GetValue(0)("maxdisnumber") & "") = "" Then
                     rtn = YoyangKiho & Ymd & "9000001"
                 Else
                     ' Example: a stored counter of "000041" gives 41 + 1 = 42, formatted as
@@ -197,7 +195,7 @@ Public Module modCareSupply
     ''' "9100001". It increments the whole stored number instead of rebuilding it from YoyangKiho
     ''' and Ymd.
     ''' </summary>
-    Public Function disInNumberSeek(tCon As DbConnection, Saup As String, Ymd As String, YoyangKiho As String) As String
+    Public Function disInNumberSeek(tCon As MySqlConnection, Saup As String, Ymd As String, YoyangKiho As String) As String
         Dim SQL, rtn As String
         Dim dRec As DataTable
 
@@ -212,7 +210,7 @@ Public Module modCareSupply
 
         Else
             With dRec.Select()
-                If IsDBNull(.GetValue(0)("maxdisnumber")) Or Trim(CStr(.GetValue(0)("maxdisnumber") & "")) = "" Then
+                If IsDBNull(.GetValue(0)("maxdisnumber")) Or Trim(.GetValue(0)("maxdisnumber") & "") = "" Then
                     rtn = YoyangKiho & Ymd & "9100001"
                 Else
                     ' The full stored number is incremented as a Decimal, which holds all its 23
@@ -231,7 +229,7 @@ Public Module modCareSupply
     ''' True only when the computer table holds a row for this name with computer_winversion '10'
     ''' and computer_buildversion at or above '10.0.15063'. A name with no such row returns False.
     ''' </summary>
-    Public Function windowsVersionCheck(tCon As DbConnection, computerName As String) As Boolean
+    Public Function windowsVersionCheck(tCon As MySqlConnection, computerName As String) As Boolean
         Dim SQL As String
         SQL = " SELECT * FROM computer "
         SQL = SQL & " WHERE computer_name = '" & MySqlHelper.EscapeString(If(computerName, "")) & "' "
@@ -325,7 +323,6 @@ Public Module modCareSupply
     Public Function GetWsValue(ByVal mInx As Integer, ByVal msgKey As String) As String
         Dim lResult As String
         Dim msgVal As String
-        Dim lpValue As String
 
         lResult = ""
         ' The native call writes into the string it is given, so the 1024-space buffer must exist
@@ -333,8 +330,7 @@ Public Module modCareSupply
         msgVal = Space$(1024)
         Try
             WS_GetValue(mInx, msgKey, msgVal)
-            lpValue = GetStr(msgVal, msgVal.Length)
-            lResult = RTrim(lpValue)
+            lResult = RTrim(GetStr(msgVal, msgVal.Length))
         Catch ee As Exception
             MsgBox(ee.Message)
         End Try
