@@ -6,19 +6,19 @@ Partial Public Class frmCareList
 
     Private Function ListReadIb(Saup As String, Weibgu As String, Symd As String, Eymd As String, Inx As Integer, Optional sChart As String = "", Optional Process As String = "1") As Boolean
         Dim tQuery As String = ""
-        Dim ds As DataTable
+        Dim dt As DataTable
         Dim iGubun As String = ""
         Dim iAuto As Double = 0
         Dim chArt As String = ""
         Dim yuHyung As String = "", jaBo As String = "", kwaMok As String = "", kwaMokName As String = ""
-        Dim iBalk As String = "", iChal As String = "", iTeal As String = "", suName As String = ""
+        Dim ibYmd As String = "", chYmd As String = "", teYmd As String = "", suName As String = ""
         Dim lRow As Long = 0
 
-        Dim sGubun As String = ""
+        Dim admNumber As String = ""
         Dim Jong As String = "", juMin As String = ""
-        Dim iHyu As String = "", iT_ilsu As Long = 0, iR_ilsu As Long = 0, sBon As Double = 0, sChung As Double = 0, sBigub As String = "", sDate As String = "", sPreg As Double = 0, sPregBig As Double = 0
-        Dim ChalT As String = ""
-        Dim sChkH As Integer = HapCheckBox.CheckState
+        Dim inGubun As String = "", iT_ilsu As Long = 0, iR_ilsu As Long = 0, sBon As Double = 0, sChung As Double = 0, skCode As String = "", sDate As String = "", sPreg As Double = 0, sPregBig As Double = 0
+        Dim chkDate As String = ""
+        Dim sChkH As CheckState = HapCheckBox.CheckState
 
         '구분값 변환
         If Inx = 0 Then
@@ -56,12 +56,12 @@ Partial Public Class frmCareList
         ' The subtotal breaks below depend on this order by msg4_chymd. Any other sort would split
         ' one day's records across several subtotal groups.
         tQuery = tQuery & " ORDER BY msg4_chymd ASC, msg4_chart ASC "
-        ds = My_SELECT(myCon, tQuery, WSREC.DBDir)
+        dt = My_SELECT(myCon, tQuery, WSREC.DBDir)
 
         ' When there is no data, the sheets have already been switched but the row count is left
         ' unchanged.
-        If ds.Rows.Count = 0 Then
-            ds = Nothing
+        If dt.Rows.Count = 0 Then
+            dt = Nothing
             Return False
         End If
 
@@ -70,41 +70,41 @@ Partial Public Class frmCareList
         '총 카운트
         Dim totCount As Long = 0
 
-        Dim iAmt_s1 As Double = 0
-        Dim iAmt_f1 As Double = 0
-        Dim iAmt_tot1 As Double = 0
-        Dim iAmt_per1 As Double = 0
-        Dim iQty_h1 As Double = 0
+        Dim hapBon1 As Double = 0
+        Dim hapChung1 As Double = 0
+        Dim hapPreg1 As Double = 0
+        Dim hapPregBig1 As Double = 0
+        Dim hapCnt1 As Double = 0
 
-        Dim iAmt_s2 As Double = 0
-        Dim iAmt_f2 As Double = 0
-        Dim iAmt_tot2 As Double = 0
-        Dim iAmt_per2 As Double = 0
-        Dim iQty_h2 As Double = 0
+        Dim hapBon2 As Double = 0
+        Dim hapChung2 As Double = 0
+        Dim hapPreg2 As Double = 0
+        Dim hapPregBig2 As Double = 0
+        Dim hapCnt2 As Double = 0
 
-        Dim iAmt_s3 As Double = 0
-        Dim iAmt_f3 As Double = 0
-        Dim iAmt_tot3 As Double = 0
-        Dim iAmt_per3 As Double = 0
-        Dim iQty_h3 As Double = 0
+        Dim hapBon3 As Double = 0
+        Dim hapChung3 As Double = 0
+        Dim hapPreg3 As Double = 0
+        Dim hapPregBig3 As Double = 0
+        Dim hapCnt3 As Double = 0
 
-        Dim iAmt_s4 As Double = 0
-        Dim iAmt_f4 As Double = 0
-        Dim iAmt_tot4 As Double = 0
-        Dim iAmt_per4 As Double = 0
-        Dim iQty_h4 As Double = 0
+        Dim hapBon4 As Double = 0
+        Dim hapChung4 As Double = 0
+        Dim hapPreg4 As Double = 0
+        Dim hapPregBig4 As Double = 0
+        Dim hapCnt4 As Double = 0
 
-        Dim msg4_admdisnumber As String = ""
+        Dim disNumber As String = ""
 
         With sprCareList.Sheets(1)
-            totCount = ds.Rows.Count
+            totCount = dt.Rows.Count
             ' Each record can be followed by at most three break subtotals, and four closing
             ' totals are added, so n records need at most n + 3(n-1) + 4 = 4n + 1 rows. For
             ' example, 10 records need at most 41 rows.
-            .RowCount = ds.Rows.Count * 4 + 1
+            .RowCount = dt.Rows.Count * 4 + 1
         End With
 
-        For Each oRow As DataRow In ds.Rows
+        For Each oRow As DataRow In dt.Rows
             ' This lets the progress bar repaint during long loads. It also lets other UI events
             ' run before the grid is complete.
             Application.DoEvents()
@@ -120,65 +120,65 @@ Partial Public Class frmCareList
             kwaMok = Trim(oRow("msg4_kwamok") & "")
             suName = Trim(oRow("msg4_suname") & "")
 
-            iBalk = Trim(oRow("msg4_ibymd") & "")
-            iChal = Trim(oRow("msg4_chymd") & "")
-            iTeal = Trim(oRow("msg4_teymd") & "")
+            ibYmd = Trim(oRow("msg4_ibymd") & "")
+            chYmd = Trim(oRow("msg4_chymd") & "")
+            teYmd = Trim(oRow("msg4_teymd") & "")
 
             Jong = Trim(oRow("msg4_jongbl") & "")
             juMin = DecryptValue(Trim(oRow("msg4jumin") & ""), Trim(oRow("msg4_enctype") & ""))
-            iHyu = Trim(oRow("msg4_ingubun") & "")
+            inGubun = Trim(oRow("msg4_ingubun") & "")
 
             '입원
             If Trim(iGubun) = "2" Then
-                sGubun = ""
-                msg4_admdisnumber = Trim(oRow("msg4_disnumber") & "")
+                admNumber = ""
+                disNumber = Trim(oRow("msg4_disnumber") & "")
                 ' These values are assigned straight from the row, so a DBNull in any of these
                 ' columns raises an InvalidCastException.
                 iT_ilsu = oRow("msg4_ilsu")
                 iR_ilsu = oRow("msg4_toyakilsu")
                 sBon = oRow("msg4_bonkumak")
                 sChung = oRow("msg4_chungkumak")
-                sBigub = Trim(oRow("msg4_skcode") & "")
+                skCode = Trim(oRow("msg4_skcode") & "")
                 sDate = Trim(oRow("msg4_admdate") & "")
                 sPreg = oRow("msg4_pregkumak")
                 sPregBig = oRow("msg4_pregbigup")
             Else
-                sGubun = Trim(oRow("msg4_admnumber") & "")
-                msg4_admdisnumber = Trim(oRow("msg4_admdisnumber") & "")
+                admNumber = Trim(oRow("msg4_admnumber") & "")
+                disNumber = Trim(oRow("msg4_admdisnumber") & "")
                 iT_ilsu = oRow("msg4_admilsu")
                 iR_ilsu = oRow("msg4_admtoyakilsu")
                 sBon = oRow("msg4_admbonkumak")
                 sChung = oRow("msg4_admchungkumak")
-                sBigub = Trim(oRow("msg4_admskcode") & "")
+                skCode = Trim(oRow("msg4_admskcode") & "")
                 sDate = Trim(oRow("msg4_admdate") & "")
                 sPreg = oRow("msg4_admpregkumak")
                 sPregBig = oRow("msg4_admpregbigup")
             End If
 
-            ' ChalT is empty before the first record, so no subtotal row comes before it. Breaks
-            ' are written only when the subtotal box is exactly Checked (1), not Indeterminate.
-            If Trim(ChalT) <> Trim(iChal) And Trim(ChalT) <> "" And sChkH = 1 Then
+            ' chkDate is empty before the first record, so no subtotal row comes before it. Breaks
+            ' are written only when the subtotal box is exactly Checked, not Indeterminate.
+            If Trim(chkDate) <> Trim(chYmd) And Trim(chkDate) <> "" And sChkH = CheckState.Checked Then
                 '합계띄우기
-                HapDisplay(sprCareList, lRow, 0, "♠ 일합계", 1, iQty_h1, 14, iAmt_s1, 15, iAmt_f1, -1, 0, 16, iAmt_tot1, 17, iAmt_per1, Color.FromArgb(255, 255, 192))
-                iAmt_s1 = 0 : iAmt_f1 = 0 : iAmt_tot1 = 0 : iAmt_per1 = 0 : iQty_h1 = 0
+                HapDisplay(sprCareList, lRow, 0, "♠ 일합계", 1, hapCnt1, 14, hapBon1, 15, hapChung1, -1, 0, 16, hapPreg1, 17, hapPregBig1, Color.FromArgb(255, 255, 192))
+                hapBon1 = 0 : hapChung1 = 0 : hapPreg1 = 0 : hapPregBig1 = 0 : hapCnt1 = 0
 
                 lRow = lRow + 1
 
                 ' The dates are treated as yyyyMMdd text, so characters 1-6 give the month and 1-4
                 ' give the year. A month or year break is only tested when a day break has already
                 ' happened.
-                If Mid(ChalT, 1, 6) <> Mid(iChal, 1, 6) Then
-                    HapDisplay(sprCareList, lRow, 0, "◈ 월합계", 1, iQty_h2, 14, iAmt_s2, 15, iAmt_f2, -1, 0, 16, iAmt_tot2, 17, iAmt_per2, Color.FromArgb(207, 253, 206))
+                If Mid(chkDate, 1, 6) <> Mid(chYmd, 1, 6) Then
+                    HapDisplay(sprCareList, lRow, 0, "◈ 월합계", 1, hapCnt2, 14, hapBon2, 15, hapChung2, -1, 0, 16, hapPreg2, 17, hapPregBig2, Color.FromArgb(207, 253, 206))
                     lRow = lRow + 1
 
-                    iAmt_s2 = 0 : iAmt_f2 = 0 : iAmt_tot2 = 0 : iAmt_per2 = 0 : iQty_h2 = 0
+                    hapBon2 = 0 : hapChung2 = 0 : hapPreg2 = 0 : hapPregBig2 = 0 : hapCnt2 = 0
                 End If
 
-                If Mid(ChalT, 1, 4) <> Mid(iChal, 1, 4) Then
-                    HapDisplay(sprCareList, lRow, 0, "⊙ 년합계", 1, iQty_h3, 14, iAmt_s3, 15, iAmt_f3, -1, 0, 16, iAmt_tot3, 17, iAmt_per3, Color.White)
+                If Mid(chkDate, 1, 4) <> Mid(chYmd, 1, 4) Then
+                    HapDisplay(sprCareList, lRow, 0, "⊙ 년합계", 1, hapCnt3, 14, hapBon3, 15, hapChung3, -1, 0, 16, hapPreg3, 17, hapPregBig3, Color.White)
                     lRow = lRow + 1
 
-                    iAmt_s3 = 0 : iAmt_f3 = 0 : iAmt_tot3 = 0 : iAmt_per3 = 0 : iQty_h3 = 0
+                    hapBon3 = 0 : hapChung3 = 0 : hapPreg3 = 0 : hapPregBig3 = 0 : hapCnt3 = 0
                 End If
             End If
 
@@ -188,12 +188,12 @@ Partial Public Class frmCareList
                 '성명
                 .Cells(lRow, 1).Text = Trim(suName)
                 '개시일
-                .Cells(lRow, 2).Text = Format(Val(iBalk), "0000-00-00")
-                ChalT = Trim(iChal)
+                .Cells(lRow, 2).Text = Format(Val(ibYmd), "0000-00-00")
+                chkDate = Trim(chYmd)
                 '종료일
-                .Cells(lRow, 3).Text = Format(Val(iChal), "0000-00-00")
+                .Cells(lRow, 3).Text = Format(Val(chYmd), "0000-00-00")
                 '보고일
-                .Cells(lRow, 4).Text = Format(Val(iTeal), "0000-00-00")
+                .Cells(lRow, 4).Text = Format(Val(teYmd), "0000-00-00")
                 '종별
                 .Cells(lRow, 5).Text = CodeMyungSeek("종별", Jong, False, "", False)
                 '과목
@@ -202,13 +202,13 @@ Partial Public Class frmCareList
                 '협진
                 .Cells(lRow, 7).Text = CodeMyungSeek("협진", jaBo, False, "", False)
                 '퇴원구분
-                .Cells(lRow, 8).Text = CodeMyungSeek("퇴원구분", iHyu, False, "", False)
+                .Cells(lRow, 8).Text = CodeMyungSeek("퇴원구분", inGubun, False, "", False)
                 '주민번호
                 .Cells(lRow, 9).Text = Strings.Left(juMin, 6) & "-" & Mid(juMin, 7, 1) & "******"
                 '심결번호
-                .Cells(lRow, 10).Text = Trim(sGubun)
+                .Cells(lRow, 10).Text = Trim(admNumber)
                 '디스크
-                .Cells(lRow, 11).Text = Trim(msg4_admdisnumber)
+                .Cells(lRow, 11).Text = Trim(disNumber)
                 '입원일수
                 .Cells(lRow, 12).Text = CStr(iT_ilsu)
                 '요양일수
@@ -222,7 +222,7 @@ Partial Public Class frmCareList
                 '임산부본인부담금
                 .Cells(lRow, 17).Text = Format(Val(sPregBig), "#,##0")
                 '사전급여코드
-                .Cells(lRow, 18).Text = Trim(sBigub)
+                .Cells(lRow, 18).Text = Trim(skCode)
                 '추가요양급여 심사일자
                 .Cells(lRow, 19).Text = Format(Val(sDate), "0000-00-00 00:00:00")
                 '일련번호
@@ -237,29 +237,29 @@ Partial Public Class frmCareList
 
             ' Each record adds to all four levels: day (1), month (2), year (3) and grand total
             ' (4). Only the first three are reset at breaks.
-            iAmt_s1 += sBon
-            iAmt_f1 += sChung
-            iAmt_tot1 += sPreg
-            iAmt_per1 += sPregBig
-            iQty_h1 += 1
+            hapBon1 += sBon
+            hapChung1 += sChung
+            hapPreg1 += sPreg
+            hapPregBig1 += sPregBig
+            hapCnt1 += 1
 
-            iAmt_s2 += sBon
-            iAmt_f2 += sChung
-            iAmt_tot2 += sPreg
-            iAmt_per2 += sPregBig
-            iQty_h2 += 1
+            hapBon2 += sBon
+            hapChung2 += sChung
+            hapPreg2 += sPreg
+            hapPregBig2 += sPregBig
+            hapCnt2 += 1
 
-            iAmt_s3 += sBon
-            iAmt_f3 += sChung
-            iAmt_tot3 += sPreg
-            iAmt_per3 += sPregBig
-            iQty_h3 += 1
+            hapBon3 += sBon
+            hapChung3 += sChung
+            hapPreg3 += sPreg
+            hapPregBig3 += sPregBig
+            hapCnt3 += 1
 
-            iAmt_s4 += sBon
-            iAmt_f4 += sChung
-            iAmt_tot4 += sPreg
-            iAmt_per4 += sPregBig
-            iQty_h4 += 1
+            hapBon4 += sBon
+            hapChung4 += sChung
+            hapPreg4 += sPreg
+            hapPregBig4 += sPregBig
+            hapCnt4 += 1
 
             ' totCount cannot be zero here because an empty result returned earlier. For example,
             ' record 1 of 3 gives 33.
@@ -268,19 +268,19 @@ Partial Public Class frmCareList
         Next
 
         '합계띄우기
-        If sChkH = 1 Then
+        If sChkH = CheckState.Checked Then
             ' At the end, the day, month, year and grand totals are written.
-            HapDisplay(sprCareList, lRow, 0, "♠ 일합계", 1, iQty_h1, 14, iAmt_s1, 15, iAmt_f1, -1, 0, 16, iAmt_tot1, 17, iAmt_per1, Color.FromArgb(255, 255, 192))
+            HapDisplay(sprCareList, lRow, 0, "♠ 일합계", 1, hapCnt1, 14, hapBon1, 15, hapChung1, -1, 0, 16, hapPreg1, 17, hapPregBig1, Color.FromArgb(255, 255, 192))
             lRow = lRow + 1
-            HapDisplay(sprCareList, lRow, 0, "◈ 월합계", 1, iQty_h2, 14, iAmt_s2, 15, iAmt_f2, -1, 0, 16, iAmt_tot2, 17, iAmt_per2, Color.FromArgb(207, 253, 206))
+            HapDisplay(sprCareList, lRow, 0, "◈ 월합계", 1, hapCnt2, 14, hapBon2, 15, hapChung2, -1, 0, 16, hapPreg2, 17, hapPregBig2, Color.FromArgb(207, 253, 206))
             lRow = lRow + 1
-            HapDisplay(sprCareList, lRow, 0, "⊙ 년합계", 1, iQty_h3, 14, iAmt_s3, 15, iAmt_f3, -1, 0, 16, iAmt_tot3, 17, iAmt_per3, Color.White)
+            HapDisplay(sprCareList, lRow, 0, "⊙ 년합계", 1, hapCnt3, 14, hapBon3, 15, hapChung3, -1, 0, 16, hapPreg3, 17, hapPregBig3, Color.White)
             lRow = lRow + 1
-            HapDisplay(sprCareList, lRow, 0, "♣ 총합계", 1, iQty_h4, 14, iAmt_s4, 15, iAmt_f4, -1, 0, 16, iAmt_tot4, 17, iAmt_per4, Color.FromArgb(255, 192, 128))
+            HapDisplay(sprCareList, lRow, 0, "♣ 총합계", 1, hapCnt4, 14, hapBon4, 15, hapChung4, -1, 0, 16, hapPreg4, 17, hapPregBig4, Color.FromArgb(255, 192, 128))
         End If
 
         '객체닫기
-        ds = Nothing
+        dt = Nothing
 
         Return True
 
@@ -294,7 +294,7 @@ Partial Public Class frmCareList
     End Sub
 
     ''' <summary>
-    ''' This loads the record for the active row of sheet 0. It returns False for a blank name cell,
+    ''' This loads the record for the active row of sheet 0. It returns False for a blank chart cell,
     ''' a non-numeric or zero serial in column 19, or a failed read.
     ''' </summary>
     Private Function SelectedList(ByRef careR As CareRecord) As Boolean
@@ -324,7 +324,7 @@ Partial Public Class frmCareList
             Dim iChart As String
             Dim iAuto As Double = 0
             Dim iSaup As String, iWeibgu As String
-            Dim iYH As String, iJabo As String, isKwaMok As String
+            Dim iYH As String, iJinchal As String, iYmd As String
 
             iChart = Trim(.Cells(lRow, 1).Text)
             If IsNumeric(.Cells(lRow, 19).Text) Then
@@ -337,13 +337,13 @@ Partial Public Class frmCareList
             iWeibgu = Trim(.Cells(lRow, 21).Text)
 
             iYH = Trim(.Cells(lRow, 22).Text)
-            iJabo = Trim(.Cells(lRow, 23).Text)
-            ' Dashes are removed from column 24 before it is passed as the subject code.
-            isKwaMok = Replace(.Cells(lRow, 24).Text, "-", "")
+            iJinchal = Trim(.Cells(lRow, 23).Text)
+            ' Dashes are removed from column 24 before it is passed as the visit date.
+            iYmd = Replace(.Cells(lRow, 24).Text, "-", "")
 
             If iAuto = 0 Then Return False
 
-            If Message4Read(careR, iAuto, Gubun, iSaup, iWeibgu, iChart, iYH, iJabo, isKwaMok) = False Then
+            If Message4Read(careR, iAuto, Gubun, iSaup, iWeibgu, iChart, iYH, iJinchal, iYmd) = False Then
                 Msg("의료급여 진료확인내역이 없습니다.!!", MessageBoxButtons.OK, 1, "")
                 Return False
             End If
