@@ -9,7 +9,6 @@ Partial Public Class frmCareList
         Dim footer As String
         Dim sMyung As String = ""
         Dim sTitle As String
-        Dim tMyung As String
         Dim Inx As Integer
 
         With sprCareList
@@ -26,7 +25,6 @@ Partial Public Class frmCareList
 
         Inx = sTabCare.SelectedTabIndex
 
-        tMyung = Trim(cmbSaup.Text)
         If optIb.Checked = True Then
             sTitle = "입원"
         Else
@@ -101,9 +99,9 @@ Partial Public Class frmCareList
         Dim tTitle As String
 
         Dim SV As New SaveFileDialog
-        Dim sTitle As Integer
+        Dim Inx As Integer
 
-        sTitle = sTabCare.SelectedTabIndex
+        Inx = sTabCare.SelectedTabIndex
 
         With SV
             If optIb.Checked = True Then
@@ -112,7 +110,7 @@ Partial Public Class frmCareList
                 tTitle = "외래"
             End If
 
-            Select Case sTitle
+            Select Case Inx
                 Case 0 : tMyung = "의료급여 진료승인리스트(" & tTitle & ")"
                 Case 1 : tMyung = "의료급여 진료승인장애리스트(" & tTitle & ")"
                 Case 2 : tMyung = "의료급여 진료취소대기리스트(" & tTitle & ")"
@@ -132,7 +130,7 @@ Partial Public Class frmCareList
                     Case ".xlsx"
                         sprCareList.SaveExcel(sFile, FarPoint.Excel.ExcelSaveFlags.UseOOXMLFormat Or FarPoint.Excel.ExcelSaveFlags.SaveCustomColumnHeaders)
                     Case ".csv"
-                        sprCareList.ActiveSheet.SaveTextFile(sFile, FarPoint.Win.Spread.TextFileFlags.None, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly, vbCrLf, ",", Chr(34))
+                        sprCareList.ActiveSheet.SaveTextFile(sFile, FarPoint.Win.Spread.TextFileFlags.None, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly, vbCrLf, ",", ControlChars.Quote)
                     Case Else
                         sprCareList.SaveExcel(sFile, FarPoint.Win.Spread.Model.IncludeHeaders.ColumnHeadersCustomOnly)
                 End Select
@@ -164,9 +162,7 @@ Partial Public Class frmCareList
             Msg(CurrentUserRecord.Name & "님은 `조회`권한이 없습니다.!!" & vbCrLf & vbCrLf & "권한관리자에게 문의하세요.!!", MessageBoxButtons.OK, 1, "")
             Exit Sub
         End If
-        With cmbSaup
-            ListLoad()
-        End With
+        ListLoad()
 
     End Sub
 
@@ -254,9 +250,8 @@ Partial Public Class frmCareList
         Dim pregbigup As Double
         Dim pregkumak As Double
 
-        ' CheckState as an Integer: 1 is Checked. Both Unchecked (0) and Indeterminate (2) turn
-        ' the total rows off.
-        Dim chkHapInx As Integer = HapCheckBox.CheckState
+        ' Only Checked turns the total rows on. Both Unchecked and Indeterminate turn them off.
+        Dim chkHapInx As CheckState = HapCheckBox.CheckState
         Dim iHap, iHap1, iHap2, iHap3, iHap4 As Double    '일별합
         Dim mHap, mHap1, mHap2, mHap3, mHap4 As Double    '월별합
         Dim yHap, yHap1, yHap2, yHap3, yHap4 As Double    '년별합
@@ -361,11 +356,11 @@ Partial Public Class frmCareList
                 With .Cells
 
                     ' Total rows are written only when the date changes from a date already seen
-                    ' and HapCheckBox is fully checked (CheckState 1). The month and year checks
+                    ' and HapCheckBox is fully checked. The month and year checks
                     ' sit inside the day check, so the rows come out as day, then month, then
                     ' year, each placed before the first row of the new date.
                     If Trim(chkDate) <> Trim(ymd) Then
-                        If Trim(chkDate) <> "" And chkHapInx = 1 Then   '일단위 합산
+                        If Trim(chkDate) <> "" And chkHapInx = CheckState.Checked Then   '일단위 합산
                             HapDisplay(sprCareList, DtCnt, 0, "♠ 일합계", 1, iCnt, 11, iHap, 12, iHap1, 13, iHap2, 14, iHap3, 15, iHap4, Color.FromArgb(255, 255, 192))
                             iHap = 0 : iHap1 = 0 : iHap2 = 0 : iHap3 = 0 : iHap4 = 0 : iCnt = 0
                             DtCnt = DtCnt + 1
@@ -455,7 +450,7 @@ Partial Public Class frmCareList
                 End With
             Next
 
-            If chkHapInx = 1 Then
+            If chkHapInx = CheckState.Checked Then
 
                 ' After the loop, this closes out the last day, month and year and adds the grand
                 ' total.
