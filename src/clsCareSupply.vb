@@ -177,10 +177,9 @@ Public Class clsCareSupply
         Dim errCod, errDsc As String
         Dim i As Integer
 
-        Dim Buho As String
         Dim ndisSymd As String
 
-        Dim client_key As String = Trim(WSREC.Setup158)
+        Dim sURL As String = Trim(WSREC.Setup158)
         ' SETUP237 is reread on every call and written into the rows saved below.
         SETUP237 = ServerSetupRead("00", "171")
         Dim clientJumin As String = ""
@@ -236,9 +235,7 @@ Public Class clsCareSupply
         ' earlier row for this key and day is already gone.
         My_EXECUTE(myCon, vSql, "")
 
-        Dim msgY As String
-
-        vRet = CertificationLogin(client_key)
+        vRet = CertificationLogin(sURL)
 
         ' On failure the error code and text are read from record 0, and the label below closes
         ' the session.
@@ -542,7 +539,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "1", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "1", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson2) = "" Then
@@ -551,7 +548,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "2", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "2", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson3) = "" Then
@@ -560,7 +557,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "3", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "3", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson4) = "" Then
@@ -569,7 +566,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "4", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "4", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson5) = "" Then
@@ -578,7 +575,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "5", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "5", Ymd)
                     End If
                 End If
 
@@ -589,7 +586,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "9", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "9", Ymd)
                     End If
                 End If
 
@@ -599,7 +596,7 @@ closeSession:
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
 
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "A", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "A", Ymd)
                     End If
                 End If
 
@@ -608,7 +605,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "B", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "B", Ymd)
                     End If
                 End If
                 If Trim(.dentImpl1) = "" Then
@@ -616,7 +613,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "C", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "C", Ymd)
                     End If
                 End If
                 If Trim(.dentImpl2) = "" Then
@@ -624,7 +621,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "D", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "D", Ymd)
                     End If
                 End If
 
@@ -633,7 +630,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "E", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "E", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson11) = "" Then
@@ -641,7 +638,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "F", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "F", Ymd)
                     End If
                 End If
 
@@ -650,7 +647,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "H", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "H", Ymd)
                     End If
                 End If
 
@@ -659,7 +656,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "I", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "I", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson14) = "" Then
@@ -667,7 +664,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "J", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "J", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson15) = "" Then
@@ -675,7 +672,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "K", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "K", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson16) = "" Then
@@ -683,7 +680,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "L", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "L", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson12) = "" Then
@@ -691,7 +688,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "M", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "M", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson17) = "" Then
@@ -699,7 +696,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "N", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "N", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson18) = "" Then
@@ -707,7 +704,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "O", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "O", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson19) = "" Then
@@ -715,7 +712,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "P", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "P", Ymd)
                     End If
                 End If
                 If Trim(.disRegPrson20) = "" Then
@@ -723,7 +720,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "Q", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "Q", Ymd)
                     End If
                 End If
                 If Trim(.slfPreprPrson) = "" Then
@@ -731,7 +728,7 @@ closeSession:
 
                     If SelRows.Length > 0 Then
                         ndisSymd = CStr(SelRows(0).Item("ndis_symd"))
-                        getDisRegPrson(myCon, client_key, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "R", Ymd)
+                        getDisRegPrson(myCon, sURL, ndisSymd, Saup, Jinchal, YoyangKiho, Jumin, Suname, clientinfo, clientJumin, nhicID, nhicPassWD, Baby, motherJumin, msgKind, motherName, "R", Ymd)
                     End If
                 End If
 
@@ -849,11 +846,10 @@ closeSession:
         Dim ndisJymd(14) As String
 
         Dim vSql As String
-        Dim ndisRow() As DataRow
 
         Dim nMsgDmyTb As DataTable
 
-        Dim SymdSeek, EymdSeek, ndisSymFm As String
+        Dim SymdSeek As String
         Dim i As Integer
 
         ' Index 0 of both arrays is never used. Slots 1 to 5 and 1 to 14 match the skcode1 to 5
@@ -1162,14 +1158,12 @@ closeSession:
 
         ChDir(BasePath)
 
-        Dim errCod As String
-        Dim errDsc As String
         Dim i As Integer
 
         Dim vRet As Integer
 
+        Dim ggQlfType As String
         Dim ggYuhyung As String
-        Dim ggJongbl As String
         Dim ggSymd As String
 
         Dim basDisRegPrson As String
@@ -1207,28 +1201,28 @@ closeSession:
 
         For i = 1 To vRet
             wsSuname = GetWsValue(i, "sujinjaJuminNm")
-            ggYuhyung = GetWsValue(i, "qlfType")
+            ggQlfType = GetWsValue(i, "qlfType")
             ggSymd = GetWsValue(i, "qlfChwidukDt")
             ggObstYn = GetWsValue(i, "obstYn")
 
             If Trim(wsSuname) = Trim(Suname) Or Trim(Baby) = "1" Then
-                ' ggJongbl holds the 04/05/06 group and is passed as nMsgDisSave's Yuhyung
+                ' ggYuhyung holds the 04/05/06 group and is passed as nMsgDisSave's Yuhyung
                 ' argument. Only indexes 1 and 3 act on it, and only when the field is empty.
-                Select Case Trim(ggYuhyung)
+                Select Case Trim(ggQlfType)
                     Case "1", "2", "4", "5", "6"
-                        ggJongbl = "04"
+                        ggYuhyung = "04"
                     Case "7"
-                        ggJongbl = "05"
+                        ggYuhyung = "05"
                     Case "8"
-                        ggJongbl = "05"
+                        ggYuhyung = "05"
                     Case Else
-                        ggJongbl = "06"
+                        ggYuhyung = "06"
                 End Select
 
                 Select Case UCase(ndisIndex)
                     Case "1"
                         basDisRegPrson = GetWsValue(i, "disRegPrson1")
-                        nMsgDisSave(tCon, "1", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "1", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "2"
                         basDisRegPrson = GetWsValue(i, "disRegPrson2")
                         nMsgDisSave(tCon, "2", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, , , , originYmd)
@@ -1241,10 +1235,10 @@ closeSession:
                                 basDisRegPrson = "F" & Mid(basDisRegPrson, 2)
                             End If
                         End If
-                        nMsgDisSave(tCon, "3", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, ggObstYn, , originYmd)
+                        nMsgDisSave(tCon, "3", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, ggObstYn, , originYmd)
                     Case "4"
                         basDisRegPrson = GetWsValue(i, "disRegPrson4")
-                        nMsgDisSave(tCon, "4", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "4", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "5"
                         basDisRegPrson = GetWsValue(i, "disRegPrson5")
                         nMsgDisSave(tCon, "5", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, , , , originYmd)
@@ -1278,34 +1272,34 @@ closeSession:
                         nMsgDisSave(tCon, "H", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, , , , originYmd)
                     Case "I"
                         basDisRegPrson = GetWsValue(i, "disRegPrson13")
-                        nMsgDisSave(tCon, "I", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "I", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "J"
                         basDisRegPrson = GetWsValue(i, "disRegPrson14")
-                        nMsgDisSave(tCon, "J", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "J", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "K"
                         basDisRegPrson = GetWsValue(i, "disRegPrson15")
-                        nMsgDisSave(tCon, "K", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "K", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "L"
                         basDisRegPrson = GetWsValue(i, "disRegPrson16")
-                        nMsgDisSave(tCon, "L", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "L", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "M"
                         basDisRegPrson = GetWsValue(i, "disRegPrson12")
-                        nMsgDisSave(tCon, "M", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "M", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "N"
                         basDisRegPrson = GetWsValue(i, "disRegPrson17")
-                        nMsgDisSave(tCon, "N", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "N", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "O"
                         basDisRegPrson = GetWsValue(i, "disRegPrson18")
-                        nMsgDisSave(tCon, "O", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "O", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "P"
                         basDisRegPrson = GetWsValue(i, "disRegPrson19")
-                        nMsgDisSave(tCon, "P", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "P", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "Q"
                         basDisRegPrson = GetWsValue(i, "disRegPrson20")
-                        nMsgDisSave(tCon, "Q", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "Q", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                     Case "R"
                         basDisRegPrson = GetWsValue(i, "slfPreprPrson")
-                        nMsgDisSave(tCon, "R", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggJongbl, , , originYmd)
+                        nMsgDisSave(tCon, "R", Jumin, wsSuname, basDisRegPrson, ggSymd, Ymd, ggYuhyung, , , originYmd)
                 End Select
             End If
         Next i
@@ -1322,8 +1316,6 @@ closeSession:
     ''' </summary>
     Function getdmdRest(ByVal tCon As MySqlConnection, ByVal sURL As String, ByVal YoyangKiho As String, ByVal Jumin As String, ByVal Suname As String, ByVal clientInfo As String, ByVal clientJumin As String, ByVal nhicID As String, ByVal nhicPassWD As String, ByRef dmdRest As Double, Optional ByVal Baby As String = "", Optional ByVal motherJumin As String = "", Optional ByVal motherName As String = "", Optional ByRef cpregRest As Double = 0) As Boolean
 
-        Dim errCod As String
-        Dim errDsc As String
         Dim i As Integer
 
         Dim vRet As Integer
