@@ -231,19 +231,19 @@ Partial Public Class frmCareList
 
     End Function
     Private Sub txtChart_ButtonCustomClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtChart.ButtonCustomClick
-        Dim oScan As Object
+        Dim oSeek As Object
         ' The search dialog is loaded from pelnodexSeek.dll at run time. Its calls are late
         ' bound and depend on Option Strict Off.
-        oScan = DllReflection("pelnodexSeek.dll", "clsSeek")
-        Dim strInsa1 As String
-        strInsa1 = ""
+        oSeek = DllReflection("pelnodexSeek.dll", "clsSeek")
+        Dim seekResult As String
+        seekResult = ""
 
-        ' strInsa1 is filled by the dialog. It stays blank when nothing is chosen.
-        oScan.InjukSearch(WSREC, myCon, "수진자명", strInsa1)
+        ' seekResult is filled by the dialog. It stays blank when nothing is chosen.
+        oSeek.InjukSearch(WSREC, myCon, "수진자명", seekResult)
 
-        If Trim(strInsa1) <> "" Then
+        If Trim(seekResult) <> "" Then
             ' The chart number is the first 8 characters of the dialog's result.
-            If WjSeek(Strings.Left(strInsa1, 8)) = True Then
+            If WjSeek(Strings.Left(seekResult, 8)) = True Then
                 btnStart.Focus()
             End If
 
